@@ -19,33 +19,16 @@ Public Class Common
     Public Shared gProfileComputerHours As String = ""
     Public Shared gProfileInternetHours As String = ""
     Public Shared gProfileName As String = ""
-    Public Shared gBlockWebSearch As String = ""
-    Public Shared gEnableSafeSearch As String = ""
     Public Shared gEmailAddress As String = ""
     Public Shared gSMTPServer As String = ""
     Public Shared gPortNumber As String = ""
     Public Shared gEmailUserName As String = ""
     Public Shared gEmailPWD As String = ""
     Public Shared gWebFiltering As String = ""
-    Public Shared gSiteEnablePWD As String = ""
     Public Shared gCompressEmailReports As String = ""
     Public Shared gInitialWarningTime As String = ""
     Public Shared gWarningIntervalTime As String = ""
     Public Shared gWarningNotificationType As String = ""
-    ''' <summary>
-    ''' Unlike the Shared globals above, these fields belong to each Common instance and start empty
-    ''' in every new instance.
-    ''' </summary>
-    Public gComputerAppStyleID As String = ""
-    Public gInternetAppStyleID As String = ""
-    Public gDayName As String = ""
-    Public gComputerFromTime As String = ""
-    Public gInternetFromTime As String = ""
-    Public gComputerToTime As String = ""
-    Public gInternetToTime As String = ""
-    Public Shared gComputerWarningCount As Integer = 0
-    Public Shared gInternetWarningCount As Integer = 0
-    Public Shared gCloseBrowserCount As Integer = 0
 
     ''' <summary>
     ''' Each Common instance owns its own connection and command objects.
@@ -60,7 +43,6 @@ Public Class Common
     ''' </summary>
     Public Shared msgErrorLog As String = ControlChars.Lf & "Please review details in " & Application.StartupPath + "\PCSErrorLog.txt file " & ControlChars.Lf & " and then please forward this file to " & ControlChars.Lf & " help@support.example " & ControlChars.Lf & " to help improve service!"
 
-    Public Shared strCCP_URL As String = "http://www.filtering.example/"
 
     Public Sub Setconnection()
         Try
@@ -143,29 +125,6 @@ Public Class Common
         Dim da As OleDbDataAdapter
         da = CreateAdapter(query)
         da.Fill(ds)
-        Return ds
-    End Function
-
-    Public Function CreateDataSetMultiple(ByVal query As String) As DataSet
-        Dim multiQueries() As String
-        Dim ds = New DataSet()
-
-        Dim da As OleDbDataAdapter
-        Try
-            ' Every ";" splits the text, including one inside a quoted literal. A trailing ";"
-            ' leaves an empty last query.
-            multiQueries = query.Split(";")
-            For i As Integer = 0 To UBound(multiQueries)
-                ' The Integer becomes the table name, so tables are named "0", "1", ... and table
-                ' i holds the result of query i.
-                ds.Tables.Add(i)
-                da = CreateAdapter(multiQueries(i))
-                da.Fill(ds.Tables(i))
-            Next
-        Catch ex As Exception
-            Throw ex
-        End Try
-
         Return ds
     End Function
 
@@ -442,57 +401,5 @@ Public Class Common
         If (userMessage <> "") Then
         End If
     End Sub
-
-    Public Sub InternetBrowsingLog(ByVal strURL As String, ByVal strUserName As String, ByVal strMaxUsrTransID As String)
-        Try
-            Dim LogPath As String = Application.StartupPath
-            'If it doesn't exist, create the file
-            If (Not (File.Exists(LogPath + "\BrowsingLog.txt"))) Then
-                File.CreateText(LogPath + "\BrowsingLog.txt").Close()
-            End If
-
-            System.GC.Collect()
-            Dim objWriter As TextWriter
-            objWriter = New StreamWriter(LogPath + "\BrowsingLog.txt", True)
-            ' URLs longer than 255 characters keep only their first 255.
-            If strURL.Length > 255 Then strURL = strURL.Substring(0, 255)
-            ' Each line has the form TransID|URL|UserName|dd MMM yyyy HH:mm:ss, with the fields
-            ' separated by pipes.
-            objWriter.WriteLine(strMaxUsrTransID & "|" & strURL & "|" & strUserName & "|" & DateTime.Now.ToString("dd MMM yyyy HH:mm:ss"))
-            objWriter.Close()
-            objWriter.Dispose()
-
-        Catch ex As Exception
-            ErrorLog(String.Empty, Environment.MachineName + "-" + Environment.UserName, "Webproxy : Common", "InternetBrowsingLog", ex.Message)
-        Finally
-            GC.Collect()
-        End Try
-    End Sub
-
-    Public Function IsSuspendUser(ByRef Username As String) As Boolean
-        IsSuspendUser = False
-        Try
-            ' The Username argument is matched against UsrAccountID_FK.
-            Dim dsSuspend As DataSet = CreateDataSet("Select * from UsrSuspendedRestriction where UsrAccountID_FK='" & (Username & "").Replace("'", "''") & "'")
-            ' Only the first matching row is checked.
-            If dsSuspend.Tables(0).Rows.Count > 0 Then
-                Dim fromDate As String = dsSuspend.Tables(0).Rows(0)("RestrictionFromDate").ToString()
-                Dim endDate As String = dsSuspend.Tables(0).Rows(0)("RestrictionEndDate").ToString()
-
-                ' The range is inclusive on both ends. For example, a restriction that starts and
-                ' ends today returns True.
-                If CDate(fromDate) <= Date.Today And CDate(endDate) >= Date.Today Then
-                    Return True
-                Else
-                    Return False
-                End If
-            Else
-                Return False
-            End If
-        Catch ex As Exception
-            ' Any failure, such as a bad date or a database error, is treated as not suspended.
-            IsSuspendUser = False
-        End Try
-    End Function
 
 End Class

@@ -189,49 +189,6 @@ Public Class Common
         dgv.RowsDefaultCellStyle.SelectionForeColor = Color.White
     End Sub
 
-    Public Shared Function GetUserSID(ByVal user As String) As String
-        Dim userSID As String = ""
-        ' WQL string literals need backslash and single quote escaped. For example, a\b'c
-        ' becomes a\\b\'c inside the quotes.
-        Dim sq As New System.Management.SelectQuery("SELECT * FROM Win32_UserAccount where Name='" & user.Replace("\", "\\").Replace("'", "\'") & "'")
-        Try
-            Using searcher As New System.Management.ManagementObjectSearcher(sq)
-                For Each userSIDObj As System.Management.ManagementObject In searcher.Get
-                    ' When several accounts match, the last one's SID wins. No match leaves
-                    ' "".
-                    userSID = userSIDObj("SID").ToString()
-                Next
-            End Using
-        Catch ex As Exception
-            ErrorLog("", Environment.MachineName, "frmUser.vb", "GetUsers : Get the SID of a user", ex.Message)
-        End Try
-        Return userSID
-    End Function
-    Public Shared Function GetUserStatus(ByVal sid As String) As Boolean
-        Dim status As Boolean = False
-        Try
-            ' An empty SID, which GetUserSID returns on no match or error, always reads as not
-            ' loaded. Registry errors below also end as False.
-            If sid = "" Then
-                Return False
-            End If
-
-            Dim regUsers As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users
-            Dim subKeys() As String = regUsers.GetSubKeyNames()
-            Dim subKey As String
-            For Each subKey In subKeys
-                ' HKEY_USERS holds a subkey named by SID for each loaded profile, plus a
-                ' "_Classes" companion. Contains matches either one, so any loaded profile for
-                ' the SID returns True.
-                If subKey.Trim.Contains(sid) Then
-                    Return True
-                End If
-            Next
-        Catch ex As Exception
-        End Try
-        Return status
-    End Function
-
     Public Function PrepareDataTable(ByVal dt As DataTable) As DataTable
         dt.Columns.Add("UserName")
         dt.Columns.Add("Type")
@@ -525,46 +482,6 @@ Public Class Common
         Return bReturnFlag
 
     End Function
-    '''=============================================================================
-    ''' <summary>
-    ''' Change the rights of the user.
-    ''' </summary>
-    ''' <param name="username">User name whom right shold be assigned.</param>
-    ''' <param name="path">Path of the file.</param>
-    ''' <param name="allow">True to allow rights, false means cannot access.</param>
-    Public Sub PermissionSet(ByVal allow As Boolean, ByVal username As String, ByVal path As String)
-        Try
-            If IO.File.Exists(path) Then
-                Dim file As New IO.FileInfo(path)
-                Dim security As System.Security.AccessControl.FileSecurity = file.GetAccessControl()
-
-                ' The rule is added for the account in the current user's domain. For a local
-                ' machine that is the computer name.
-                Dim Account As String = Environment.UserDomainName & "\" & username
-                If allow Then 'Set rights to the account/user.
-                    security.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Account, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Allow))
-                Else  'Remove rights of the account/user.
-                    ' RemoveAccessRule drops only a FullControl Allow rule matching this
-                    ' account. Deny rules and other grants stay.
-                    security.RemoveAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Account, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Allow))
-                End If
-
-                file.SetAccessControl(security)
-            End If
-
-            ' The "Disallowed Successfully!" entry is written whenever allow is False, even
-            ' when the file did not exist and nothing changed.
-            If allow Then
-            Else
-                ErrorLog("", Environment.MachineName, "COMMON", "PermissionSet: " & username, "Disallowed Successfully!")
-            End If
-
-        Catch ex As Exception
-            ErrorLog("", Environment.MachineName, "COMMON", "PermissionSet: " & username, ex.Message)
-        Finally
-            GC.Collect()
-        End Try
-    End Sub
 
 
     Public Shared Sub ErrorLog(ByVal userMessage As String, ByVal systemName As String, ByVal formName As String, ByVal functionName As String, ByVal errorDesc As String)
@@ -595,31 +512,6 @@ Public Class Common
         End Try
     End Sub
 
-    Public Sub UserLog()
-        Try
-            GC.Collect()
-            If File.Exists(Application.StartupPath & "\LoggedUser.txt") Then
-                GC.Collect()
-                ' The file is deleted and recreated so it holds only the current user name. It
-                ' never accumulates earlier names.
-                File.Delete(Application.StartupPath & "\LoggedUser.txt")
-                GC.Collect()
-            End If
-            File.CreateText(Application.StartupPath & "\LoggedUser.txt").Close()
-            GC.Collect()
-            Dim UserInfo As IO.TextWriter = New IO.StreamWriter(Application.StartupPath & "\LoggedUser.txt", True)
-            UserInfo.WriteLine(Environment.UserName)
-            UserInfo.Flush()
-            UserInfo.Close()
-            UserInfo.Dispose()
-
-        Catch ex As Exception
-            ErrorLog("", Environment.MachineName, "EvreRen:Common", "UserLog", ex.Message)
-        Finally
-            GC.Collect()
-        End Try
-    End Sub
-
     Public Sub KillProcess(ByVal strProcessName As String)
         Dim clsProcess() As Process = Process.GetProcesses()
         Dim strCheck As String
@@ -640,92 +532,9 @@ Public Class Common
         Next
     End Sub
 
-    Public Function CheckProcess(ByVal strProcessName As String) As Boolean
-        Dim clsProcess() As Process = Process.GetProcesses()
-        Dim strCheck As String
-        Dim blnCheck As Boolean = False
-        strCheck = strProcessName
-
-        For Each p As Process In clsProcess
-            ' Uses the same name rule as KillProcess: lowercase, no extension.
-            If p.ProcessName.ToLower.Equals(strCheck) Then
-                blnCheck = True
-                Exit For
-            End If
-        Next
-
-        Return blnCheck
-    End Function
-
 
 #Region "SQL Connection"
-    '==========================
-    'Get Connection String
-    '==========================
-    Public Sub SetconnectionSQL()
-        Try
-            Dim ds As DataSet
-            Dim constrSQL As String = ""
-            Dim database As String = ""
-            Dim password As String = ""
-            Dim userId As String = ""
-            Dim dataSource As String = ""
 
-            ' Only the first row flagged IsPrimary is used. With no such row, connSQL is left
-            ' as it was, possibly Nothing, and no message is shown.
-            ds = CreateDataSet("SELECT * FROM MstServerList WHERE IsPrimary = True")
-            If ds.Tables.Count > 0 Then
-                If ds.Tables(0).Rows.Count > 0 Then
-
-                    dataSource = Trim(ds.Tables(0).Rows(0)("SQLDataSource"))
-                    userId = Trim(ds.Tables(0).Rows(0)("SQLUserID"))
-                    password = Trim(ds.Tables(0).Rows(0)("SQLPassword"))
-                    database = Trim(ds.Tables(0).Rows(0)("SQLDatabaseName"))
-
-                    constrSQL = "Persist Security Info=false;User ID=" & userId & ";password=" & password & ";Initial Catalog=" & database & ";Data Source=" & dataSource
-                    connSQL = New SqlConnection(constrSQL)
-
-                    If connSQL.State = ConnectionState.Closed Then connSQL.Open()
-                End If
-            End If
-
-        Catch ex As Exception
-            ' Connection failures are reported only by message box. connSQL may stay unopened
-            ' and callers continue.
-            MessageShow_Error("Child Safe Solutions cannot currently check for new updates." & Chr(13) & Chr(10) _
-            & "Please make sure you are connected to the internet and try again at a later time.")
-        Finally
-            GC.Collect()
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' Builds the connection from the fixed values below instead of MstServerList.
-    ''' </summary>
-    Public Sub SetconnectionSQL(ByVal bOldFunction As Boolean)
-        Try
-            Dim constrSQL As String = ""
-            Dim database As String = ""
-            Dim password As String = ""
-            Dim userId As String = ""
-            Dim dataSource As String = ""
-
-            dataSource = "203.0.113.10"
-            userId = "<sql-user>"
-            password = "<sql-password>"
-            database = "<sql-database>"
-            constrSQL = "Persist Security Info=false;User ID=" & userId & ";password=" & password & ";Initial Catalog=" & database & ";Data Source=" & dataSource
-            connSQL = New SqlConnection(constrSQL)
-
-            If connSQL.State = ConnectionState.Closed Then connSQL.Open()
-
-        Catch ex As Exception
-            MessageShow_Error("Child Safe Solutions cannot currently check for new updates." & Chr(13) & Chr(10) _
-            & "Please make sure you are connected to the internet and try again at a later time.")
-        Finally
-            GC.Collect()
-        End Try
-    End Sub
 
     '====================
     'Close Connection
@@ -812,22 +621,5 @@ Public Class Common
     End Function
 
 #End Region
-
-    Public Shared Function IsFileLocked(ByVal file As FileInfo) As Boolean
-        Dim stream As FileStream = Nothing
-        Try
-            ' FileShare.None fails with IOException while any other handle is open, which
-            ' counts as locked. Other exceptions, such as denied access, propagate to the
-            ' caller.
-            stream = file.Open(FileMode.Open, FileAccess.ReadWrite, FileShare.None)
-        Catch ex As IOException
-            Return True
-        Finally
-            If stream IsNot Nothing Then stream.Close()
-        End Try
-
-        'file is not locked
-        Return False
-    End Function
 
 End Class

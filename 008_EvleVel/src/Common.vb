@@ -148,7 +148,7 @@ Partial Public Class Common
     Public Sub Setconnection()
         Try
             Dim strDBPath As String = ""
-            strDBPath = Application.StartupPath + "\Database\" + "PCS.mdb"
+            strDBPath = If(strAppPath <> "", strAppPath, Application.StartupPath) + "\Database\" + "PCS.mdb"
 
             If (Environment.GetEnvironmentVariable("PROCESSOR_ARCHITECTURE").ToString().ToUpper.Equals("X86")) Then
                 constr = "Provider=Microsoft.Jet.OLEDB.4.0;"
@@ -755,7 +755,7 @@ Partial Public Class Common
                     i = 0
                     Do
 
-                        res = (VarPing.ping(System.Net.IPAddress.Parse(CType(dr("ServerURL"), String))) = 1)
+                        res = (VarPing.SendEcho(System.Net.IPAddress.Parse(CType(dr("ServerURL"), String))) = 1)
 
                         If res = True Then
                             IPADD = dr("ServerURL") & ""
@@ -783,7 +783,7 @@ Partial Public Class Common
                 aa = 0
 
                 Do
-                    res = (VarPing.ping(System.Net.IPAddress.Parse(CType(dr("ServerURL"), String))) = 1)
+                    res = (VarPing.SendEcho(System.Net.IPAddress.Parse(CType(dr("ServerURL"), String))) = 1)
                     If res = True Then
 
                         j = 1
