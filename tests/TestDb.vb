@@ -4,6 +4,19 @@
 Public NotInheritable Class TestDb
     Private Shared constr As String
 
+    <Runtime.InteropServices.DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(argc As Integer, argv As String()) As Integer
+    End Function
+
+    ''' <summary>
+    ''' Application.StartupPath is the folder of the process's first argument, which under dotnet test
+    ''' is the SDK's test host; Mono is told the tests' own folder (tests/bin) instead, where the
+    ''' programs' files are, so that Common finds Database\PCS.mdb there.
+    ''' </summary>
+    Shared Sub New()
+        mono_runtime_set_main_args(1, {IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tests.dll")})
+    End Sub
+
     Public Shared ReadOnly Property Folder As String
         Get
             Return IO.Path.Combine(Application.StartupPath, "Database")
