@@ -83,7 +83,8 @@ Friend Module JetSql
                         out.Add(New Tok(Kind.Word, "jet_now()"))
                     ElseIf w = "delete" AndAlso nxt IsNot Nothing AndAlso nxt.S = "*" Then
                         out.Add(t)
-                        toks(toks.IndexOf(nxt)).S = ""
+                        nxt.K = Kind.Space
+                        nxt.S = ""
                     Else
                         out.Add(t)
                     End If
@@ -93,7 +94,7 @@ Friend Module JetSql
                     out.Add(New Tok(Kind.Param, "@p" & nParam))
                     nParam += 1
                 Case Else
-                    If t.S <> "" Then out.Add(t)
+                    out.Add(t)
             End Select
         Next
         ConvertTexts(out, columns)

@@ -156,12 +156,21 @@ Public Class OleDbDataReader
 
     Private ReadOnly r As SqliteDataReader
     Private ReadOnly types() As Type
+    Private ReadOnly names() As String
 
     Friend Sub New(reader As SqliteDataReader)
         r = reader
         ReDim types(r.FieldCount - 1)
+        ReDim names(r.FieldCount - 1)
+        Dim expr As Integer = 1000
         For i As Integer = 0 To r.FieldCount - 1
             types(i) = JetSql.ClrType(r.GetDataTypeName(i))
+            ' an expression without an alias is named Expr1000, Expr1001, ... as in Jet
+            names(i) = r.GetName(i)
+            If names(i).Contains("(") Then
+                names(i) = "Expr" & expr
+                expr += 1
+            End If
         Next
     End Sub
 
@@ -179,7 +188,7 @@ Public Class OleDbDataReader
     End Property
 
     Public Function GetName(i As Integer) As String
-        Return r.GetName(i)
+        Return names(i)
     End Function
 
     Public Function Read() As Boolean
@@ -198,7 +207,7 @@ Public Class OleDbDataReader
 
     Default Public ReadOnly Property Item(name As String) As Object
         Get
-            Return GetValue(r.GetOrdinal(name))
+            Return GetValue(Array.FindIndex(names, Function(n) n.Equals(name, StringComparison.OrdinalIgnoreCase)))
         End Get
     End Property
 
