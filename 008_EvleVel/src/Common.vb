@@ -954,7 +954,7 @@ QueryValueExError:
         Dim hKey As Long
         Dim lRetVal As Long
 
-        lRetVal = RegCreateKeyEx(lPredefinedKey, sNewKeyName, 0&, vbNullString, REG_OPTION_NON_VOLATILE, KEY_ALL_ACCESS, 0&, hKey, lRetVal)
+        lRetVal = RegCreateKeyEx(lPredefinedKey, sNewKeyName, 0&, "", REG_OPTION_NON_VOLATILE, KEY_ALL_ACCESS, 0&, hKey, lRetVal)
         lRetVal = RegCloseKey(hKey)
     End Function
 
