@@ -104,7 +104,7 @@ Class USERSESSION
       Dim intReturn As Integer = WTSEnumerateSessions(ServerHandle, 0, 1, ppSessionInfo, pCount)
 
       Dim dataSize As Integer = Marshal.SizeOf(GetType(WTS_SESSION_INFO))
-      Dim current As Int32 = CInt(CType(ppSessionInfo, IntPtr))
+      Dim current As Int64 = ppSessionInfo.ToInt64()
       Dim bytes_returned As UInt32 = 0
 
       If intReturn <> 0 Then

@@ -726,7 +726,7 @@ Partial Public Class Common
 
                 If i = 0 Then
                     strOldServerList = " where ServerURL <> '" & Replace(strOldServer(0), "'", "''") & "'"
-                ElseIf strOldServer(i) <> "" And i <> 0 Then
+                ElseIf i <= UBound(strOldServer) AndAlso strOldServer(i) <> "" And i <> 0 Then
                     strOldServerList = strOldServerList & " and ServerURL <> '" & Replace(strOldServer(i), "'", "''") & "'"
                 Else
                     arraysize = i
@@ -781,6 +781,7 @@ Partial Public Class Common
             For Each dr As DataRow In dsServer.Tables(0).Rows
 
                 aa = 0
+                j = 0
 
                 Do
                     res = (VarPing.SendEcho(System.Net.IPAddress.Parse(CType(dr("ServerURL"), String))) = 1)
