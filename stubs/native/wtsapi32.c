@@ -2,14 +2,10 @@
    libWtsapi32.so): WTSOpenServer, WTSCloseServer, WTSEnumerateSessions, WTSFreeMemory,
    WTSQuerySessionInformation, as declared in 004 USERSESSION.vb. The sessions are this machine's
    logins as utmp lists them (`who`); with none there (a container, a CI runner), the running
-   user's session is the one console session. Whatever server is named, this machine answers.
-   Memory handed out lies below 2 GB (MAP_32BIT), as in the 32-bit process USERSESSION expects:
-   it walks the session array through an Int32. */
-#define _GNU_SOURCE
+   user's session is the one console session. Whatever server is named, this machine answers. */
 #include <pwd.h>
-#include <stdint.h>
+#include <stdlib.h>
 #include <string.h>
-#include <sys/mman.h>
 #include <unistd.h>
 #include <utmpx.h>
 
@@ -21,23 +17,9 @@ typedef struct {
 
 enum { WTSUserName = 5, WTSWinStationName = 6, WTSDomainName = 7 };
 
-/* Each block starts with its own length, so WTSFreeMemory can give it back. */
-static void *wts_alloc(size_t size)
-{
-    size_t *p = mmap(NULL, size + 16, PROT_READ | PROT_WRITE,
-                     MAP_PRIVATE | MAP_ANONYMOUS | MAP_32BIT, -1, 0);
-    if (p == MAP_FAILED)
-        return NULL;
-    *p = size + 16;
-    return (char *)p + 16;
-}
-
 void WTSFreeMemory(void *memory)
 {
-    if (memory) {
-        size_t *p = (size_t *)((char *)memory - 16);
-        munmap(p, *p);
-    }
+    free(memory);
 }
 
 void *WTSOpenServer(const char *name)
@@ -87,7 +69,7 @@ int WTSEnumerateSessions(void *server, unsigned int reserved, unsigned int versi
         return 0;
     while (session(n + 1, user, line))
         n++;
-    list = wts_alloc((size_t)n * (sizeof *list + sizeof line));
+    list = malloc((size_t)n * (sizeof *list + sizeof line));
     if (!list)
         return 0;
     names = (char *)(list + n);
@@ -120,7 +102,7 @@ int WTSQuerySessionInformation(void *server, int sessionId, int infoClass, char 
         value = host;
     else
         return 0;
-    *buffer = wts_alloc(strlen(value) + 1);
+    *buffer = malloc(strlen(value) + 1);
     if (!*buffer)
         return 0;
     strcpy(*buffer, value);
