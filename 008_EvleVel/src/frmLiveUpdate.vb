@@ -28,7 +28,7 @@ Public Class frmLiveUpdate
         objCommon.SetconnectionSQL()
         If objCommon.connSQL IsNot Nothing AndAlso objCommon.connSQL.State = ConnectionState.Open Then
             picServer.Image = My.Resources.servertopc2
-            lblStatus.Text = "Update server reached: " & Common.IPADD & " (" & objCommon.connSQL.DataSource & ")."
+            lblStatus.Text = "Update server reached: " & Common.IPADD & "."
         Else
             lblStatus.Text = "The update server could not be reached."
         End If
