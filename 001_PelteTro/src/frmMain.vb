@@ -173,6 +173,18 @@ Public Class frmMain
         supportForm.Show()
     End Sub
 
+    Private Sub pbxOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxOptions.Click
+        Dim optionsForm As frmOptions = New frmOptions
+        optionsForm.MdiParent = Me
+        optionsForm.Show()
+    End Sub
+
+    Private Sub pbxReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxReport.Click
+        Dim reportsForm As frmReports = New frmReports
+        reportsForm.MdiParent = Me
+        reportsForm.Show()
+    End Sub
+
 #End Region
 
 #Region "Notify Ipo Events"
