@@ -2,7 +2,6 @@ Option Explicit On
 
 Imports System.Data.SqlClient
 Imports Microsoft.Win32
-Imports System.Data
 Imports System.DirectoryServices.ActiveDirectory
 Imports System.DirectoryServices
 Imports System.Management
