@@ -189,6 +189,14 @@ Public Class frmMain
 
 #Region "Notify Ipo Events"
 
+    ''' <summary>
+    ''' The skin is docked over the whole form, above the MDI client; it goes under it so the windows
+    ''' opened inside (Home, Reports, Options, Support) show, with the menu buttons still on top.
+    ''' </summary>
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Theme1.SendToBack()
+    End Sub
+
     Private Sub tsmiSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiSettings.Click
 
     End Sub
