@@ -26,6 +26,15 @@ Partial Public Class frmEditUser
       Return strDisplay
    End Function
 
+   ''' <summary>
+   ''' Time text of a schedule slot: rval whole hours, plus 30 minutes when dval (the true half-step value)
+   ''' is greater than rval; 24 is the last minute of the day. (8, 8) gives "08:00", (8.5, 8) "08:30".
+   ''' </summary>
+   Private Function getFormatTime(ByVal dval As Double, ByVal rval As Double, Optional ByVal bShowSeconds As Boolean = True) As String
+      If rval = 24 Then Return IIf(bShowSeconds, "23:59:59", "23:59")
+      Return Format(rval, "00") & IIf(dval > rval, ":30", ":00") & IIf(bShowSeconds, ":00", "")
+   End Function
+
     ''' <summary>
     ''' Gets User selected Internet usage data
     ''' </summary>
@@ -85,7 +94,7 @@ Partial Public Class frmEditUser
       End If
    End Function
 
-   Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+   Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
       Dim del As New DelegateLoadTreeViewDir(AddressOf LoadTreeViewDir)
       ' Invoke runs LoadTreeViewDir on the UI thread and blocks the worker until it returns, since
       ' controls may only be touched from the thread that created them.
@@ -151,15 +160,15 @@ Partial Public Class frmEditUser
          If cmb.GetItemText(cmb.SelectedItem) = "" Then
          Else
             ' The current choice is read before the list below is cleared, because Items.Clear
-            ' drops the selection. Only the first two characters are kept, so "5 Hours" becomes
-            ' "5" and "12 Hours" becomes "12".
-            Common.gProfileComputerHours = cmb.GetItemText(cmb.SelectedItem).Substring(0, 2).Trim()
+            ' drops the selection. Only the number before the space is kept, so "5 Hours" becomes
+            ' "5" and "168 Hours" becomes "168".
+            Common.gProfileComputerHours = cmb.GetItemText(cmb.SelectedItem).Split(" ")(0)
          End If
          strDaily_Hours = Common.gProfileComputerHours
       Else
          If cmb.GetItemText(cmb.SelectedItem) = "" Then
          Else
-            Common.gProfileInternetHours = cmb.GetItemText(cmb.SelectedItem).Substring(0, 2).Trim()
+            Common.gProfileInternetHours = cmb.GetItemText(cmb.SelectedItem).Split(" ")(0)
          End If
          strDaily_Hours = Common.gProfileInternetHours
       End If

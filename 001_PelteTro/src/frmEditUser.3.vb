@@ -50,7 +50,7 @@ Partial Public Class frmEditUser
                         If cColor = Color.Red Then
                             cmbInternetHours.SelectedIndex = 0
                         Else
-                            cmbInternetHours.SelectedIndex = cmbComputerHours.Items.Count - 1
+                            cmbInternetHours.SelectedIndex = cmbInternetHours.Items.Count - 1
                         End If
 
                         cmbInternetHours_SelectionChangeCommitted(sender, e)

@@ -9,7 +9,7 @@ Imports Microsoft.Win32
 Partial Public Class frmEditUser
     Inherits System.Windows.Forms.Form
 
-    Private oCommon As Common
+    Private oCommon As New Common
 
     ''' <summary>
     ''' Doubles each single quote so the value can sit inside a single-quoted SQL literal, e.g.
@@ -96,7 +96,7 @@ Partial Public Class frmEditUser
         Return boolValid
     End Function
 
-    Private Sub rbtnComputerPerWeek_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbtnComputerPerWeek_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnComputerPerWeek.CheckedChanged
         ' CheckedChanged also fires on the button being unchecked, so only the newly checked
         ' period rebuilds the grid and hours list.
         If rbtnComputerPerWeek.Checked Then
@@ -106,7 +106,7 @@ Partial Public Class frmEditUser
         End If
     End Sub
 
-    Private Sub rbtnComputerPerDay_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbtnComputerPerDay_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnComputerPerDay.CheckedChanged
         If rbtnComputerPerDay.Checked Then
             PopulateFlexGrid(c1flexClassicRestrictionComputer, "Day")
             PopulateHoursList("Day", cmbComputerHours)
@@ -532,7 +532,7 @@ Partial Public Class frmEditUser
     ''' Checking or unchecking a node applies the same state to all its descendants. Each Checked
     ''' change below raises this event again, which stops at leaf nodes.
     ''' </summary>
-    Private Sub TreeView2_AfterCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub TreeView2_AfterCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView2.AfterCheck
         Dim nod As TreeNode
         nod = e.Node
         Dim is_checked As Boolean = nod.Checked
@@ -540,7 +540,7 @@ Partial Public Class frmEditUser
             SetSubtreeChecked(nod.Nodes(i), is_checked)
         Next i
     End Sub
-    Private Sub TreeView2_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
+    Private Sub TreeView2_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView2.NodeMouseClick
         If e.Node.IsSelected Then Exit Sub
         If Not e.Node.Parent Is Nothing Then
             Dim ExistsSelected As Boolean = False

@@ -249,7 +249,7 @@ L1:             If bLoadFolder Then
         End Try
     End Sub
 
-    Private Sub trvProgramList_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub trvProgramList_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles trvProgramList.BeforeExpand
         Try
             ' The root's children are built up front in LoadTreeViewDir. Other nodes are refilled
             ' from disk on every expand, so children are always rebuilt from the folder's current
@@ -266,7 +266,7 @@ L1:             If bLoadFolder Then
             GC.Collect()
         End Try
     End Sub
-    Private Sub trvProgramList_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
+    Private Sub trvProgramList_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles trvProgramList.NodeMouseClick
         Try
             If e.Node.IsSelected = True Then
                 ' A click toggles allowed (1) and blocked (2). A mixed folder (4) becomes allowed.
@@ -413,17 +413,17 @@ Jump:           If tNodeParent.Tag <> "0" Then ChangeAccess(tNodeParent, "Child"
             GC.Collect()
         End Try
     End Sub
-    Private Sub btnAllowAll_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnAllowAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAllowAll.Click
         AllowAllProgram(trvProgramList.Nodes(0))
         rbtnAllowProgramAccess.Checked = True
         rbtnLockDownComputer.Checked = False
     End Sub
-    Private Sub btnRestrictAll_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnRestrictAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRestrictAll.Click
         RestrictAllProgram(trvProgramList.Nodes(0))
         rbtnAllowProgramAccess.Checked = False
         rbtnLockDownComputer.Checked = True
     End Sub
-    Private Sub tmrProgramAccess_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tmrProgramAccess_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrProgramAccess.Tick
         Try
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             If pbProgramList.Value >= 0 Then
@@ -568,13 +568,13 @@ Jump:           If tNodeParent.Tag <> "0" Then ChangeAccess(tNodeParent, "Child"
     ''' handlers set both radio buttons again, and CheckedChanged fires only on a real change, so
     ''' the calls settle after one extra round.
     ''' </summary>
-    Private Sub rbtnAllowProgramAccess_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub rbtnAllowProgramAccess_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnAllowProgramAccess.CheckedChanged
         If Not rbtnAllowProgramAccess.Checked Then
             Dim tempe As System.EventArgs = New EventArgs
             btnRestrictAll_Click(e, tempe)
         End If
     End Sub
-    Private Sub rbtnLockDownComputer_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub rbtnLockDownComputer_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnLockDownComputer.CheckedChanged
         If Not rbtnLockDownComputer.Checked Then
             Dim tempe As System.EventArgs = New EventArgs
             btnAllowAll_Click(e, tempe)

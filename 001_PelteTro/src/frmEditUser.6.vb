@@ -438,11 +438,6 @@ Partial Public Class frmEditUser
 
 #Region "HIVE"
 
-    ''' <summary>
-    ''' 2147483651 is 0x80000003, the predefined HKEY_USERS handle passed to RegLoadKey and
-    ''' RegUnLoadKey.
-    ''' </summary>
-    Const HKEY_USERS As UInteger = 2147483651UI
 
 
 #End Region

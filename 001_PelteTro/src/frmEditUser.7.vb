@@ -20,7 +20,7 @@ Partial Public Class frmEditUser
     'THe below variables uses to store the profileid when default app ic checked
 #End Region
 
-    Private Sub frmEditUser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmEditUser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
             Me.Cursor = Cursors.WaitCursor
@@ -520,10 +520,20 @@ Partial Public Class frmEditUser
         GC.Collect()
         Dispose()
     End Sub
-    Private Sub pbxCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pbxCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxCancel.Click
         btnCancel_Click(sender, e)
     End Sub
-    Private Sub pbxOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pbxOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxOK.Click
         btnOk_Click(sender, e)
+    End Sub
+    'Help
+    Private Sub PrepareHelpToolTip()
+        Dim strHelpMsg As String = "1. Select a User Profile in the grid; its restrictions apply to the account."
+        strHelpMsg &= vbNewLine & "2. Computer and Internet tabs: click cells, rows or columns and Allow or Restrict the hours."
+        strHelpMsg &= vbNewLine & "3. Programs tab: click a program to allow or block it."
+        strHelpMsg &= vbNewLine & "4. Web Filtering tab: check the categories to block; use Trusted and Restricted Sites for single sites."
+        strHelpMsg &= vbNewLine & "5. Advanced tab: check the Windows settings to restrict, then click Submit."
+        EntryTheme1.ToolTipText = strHelpMsg
+        EntryTheme1.ToolTipTitle = "Manage User Guide"
     End Sub
 End Class

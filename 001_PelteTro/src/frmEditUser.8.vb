@@ -12,12 +12,12 @@ Partial Public Class frmEditUser
     Inherits System.Windows.Forms.Form
 
 #Region "Paint Events Module"
-    Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
         e.Graphics.DrawString("Submit", New Font("Trebuchet MS", 10, FontStyle.Bold), _
         New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
     End Sub
 
-    Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxCancel.Paint
         e.Graphics.DrawString("Cancel", New Font("Trebuchet MS", 10, FontStyle.Bold), _
         New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
     End Sub
@@ -44,19 +44,19 @@ Partial Public Class frmEditUser
         New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
     End Sub
 
-    Private Sub pbxOK_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pbxOK_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.MouseEnter
         pbxOK.Image = My.Resources.options_h
     End Sub
 
-    Private Sub pbxOK_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pbxOK_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.MouseLeave
         pbxOK.Image = My.Resources.options
     End Sub
 
-    Private Sub pbxCancel_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pbxCancel_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxCancel.MouseEnter
         pbxCancel.Image = My.Resources.cancel_h
     End Sub
 
-    Private Sub pbxCancel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pbxCancel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxCancel.MouseLeave
         pbxCancel.Image = My.Resources.cancel
     End Sub
 
@@ -70,7 +70,7 @@ Partial Public Class frmEditUser
     ''' Runs on every close path. Failures are only logged and never rethrown, so the form always
     ''' finishes closing and the disposal below still runs.
     ''' </summary>
-    Private Sub frmEditUser_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmEditUser_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim ReturnLength As Integer
         Dim Result As Integer
         If bRegistryHive Then
@@ -111,10 +111,10 @@ Partial Public Class frmEditUser
             End Try
         End If
         'Dispose Dataset
-        ds.Dispose()
+        ds?.Dispose()
         dtRestrictionLevel.Dispose()
-        dtTempPWD.Dispose()
-        frm.Dispose()
+        dtTempPWD?.Dispose()
+        frm?.Dispose()
         GC.Collect()
     End Sub
 
@@ -127,7 +127,7 @@ Partial Public Class frmEditUser
     'Created    : On 12 Aug, 2011
     'Modified   : On 08 Jan, 2012
     '--------------------------------------------------------------------------------------------------------------------------
-    Private Sub btnSuspendRestrictions_Click(sender As Object, e As EventArgs)
+    Private Sub btnSuspendRestrictions_Click(sender As Object, e As EventArgs) Handles btnSuspendRestrictions.Click
         ' isSuspendSaved already True on entry takes the removal branch. Otherwise the dialog is
         ' expected to set it True when a suspension is saved. The Finally resets it to False on
         ' every path, so the next click starts from False.
@@ -202,7 +202,7 @@ Partial Public Class frmEditUser
     'Created    : On 3 Feb, 2012
     'Modified   : On 28 Jan, 2014
     '--------------------------------------------------------------------------------------------------------------------------
-    Private Sub btnLockoutUser_Click(sender As Object, e As EventArgs)
+    Private Sub btnLockoutUser_Click(sender As Object, e As EventArgs) Handles btnLockoutUser.Click
         Dim frmLockOutUser As New frmLockOutUser
         Try
             If isLockedSaved = True Then
@@ -239,7 +239,7 @@ Partial Public Class frmEditUser
     ''' <summary>
     ''' Shown modelessly, so the site list window can stay open while this form is still used.
     ''' </summary>
-    Private Sub BtnTrustedSites_Click(sender As Object, e As EventArgs)
+    Private Sub BtnTrustedSites_Click(sender As Object, e As EventArgs) Handles BtnTrustedSites.Click
         Dim frm As New frmTrustedSites
         Try
             frm.Show()
@@ -249,7 +249,7 @@ Partial Public Class frmEditUser
             GC.Collect()
         End Try
     End Sub
-    Private Sub BtnRestrictedSites_Click(sender As Object, e As EventArgs)
+    Private Sub BtnRestrictedSites_Click(sender As Object, e As EventArgs) Handles BtnRestrictedSites.Click
         Dim frm As New frmRestrictedSites
         Try
             frm.Show()
@@ -260,7 +260,7 @@ Partial Public Class frmEditUser
         End Try
     End Sub
 
-    Private Sub c1flexClassicRestrictionComputer_CellButtonClick(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub c1flexClassicRestrictionComputer_CellButtonClick(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles c1flexClassicRestrictionComputer.CellButtonClick
 
     End Sub
 
@@ -268,114 +268,114 @@ Partial Public Class frmEditUser
     ''' Allow colours the computer grid LawnGreen and Restrict colours it Red, through
     ''' SetCellBackColor.
     ''' </summary>
-    Private Sub pbxComputerAllowAll_Click(sender As Object, e As EventArgs)
+    Private Sub pbxComputerAllowAll_Click(sender As Object, e As EventArgs) Handles pbxComputerAllowAll.Click
         SetCellBackColor(c1flexClassicRestrictionComputer, Color.LawnGreen)
     End Sub
 
-    Private Sub pbxComputerAllowAll_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub pbxComputerAllowAll_MouseEnter(sender As Object, e As EventArgs) Handles pbxComputerAllowAll.MouseEnter
         pbxComputerAllowAll.Image = My.Resources.allow_h
 
     End Sub
 
-    Private Sub pbxComputerAllowAll_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub pbxComputerAllowAll_MouseLeave(sender As Object, e As EventArgs) Handles pbxComputerAllowAll.MouseLeave
         pbxComputerAllowAll.Image = My.Resources.allow
     End Sub
 
-    Private Sub pbxComputerAllowAll_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub pbxComputerAllowAll_Paint(sender As Object, e As PaintEventArgs) Handles pbxComputerAllowAll.Paint
         e.Graphics.DrawString("Allow", New Font("Trebuchet MS", 10, FontStyle.Bold), _
       New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
     End Sub
 
-    Private Sub pbxComputerRestrict_Click(sender As Object, e As EventArgs)
+    Private Sub pbxComputerRestrict_Click(sender As Object, e As EventArgs) Handles pbxComputerRestrict.Click
         SetCellBackColor(c1flexClassicRestrictionComputer, Color.Red)
     End Sub
 
-    Private Sub pbxComputerRestrict_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub pbxComputerRestrict_MouseEnter(sender As Object, e As EventArgs) Handles pbxComputerRestrict.MouseEnter
         pbxComputerRestrict.Image = My.Resources.restrict_h
     End Sub
 
-    Private Sub pbxComputerRestrict_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub pbxComputerRestrict_MouseLeave(sender As Object, e As EventArgs) Handles pbxComputerRestrict.MouseLeave
         pbxComputerRestrict.Image = My.Resources.restrict
     End Sub
 
-    Private Sub pbxComputerRestrict_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub pbxComputerRestrict_Paint(sender As Object, e As PaintEventArgs) Handles pbxComputerRestrict.Paint
         e.Graphics.DrawString("Restrict", New Font("Trebuchet MS", 10, FontStyle.Bold), _
       New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
     End Sub
 
-    Private Sub pbxComputerReset_Click(sender As Object, e As EventArgs)
+    Private Sub pbxComputerReset_Click(sender As Object, e As EventArgs) Handles pbxComputerReset.Click
         ' Reset passes False for all three flags, while a click on the grid passes True for the
         ' same three.
         AdjustRestrictionButtons(False, False, False, "Computer")
     End Sub
 
-    Private Sub pbxComputerReset_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub pbxComputerReset_MouseEnter(sender As Object, e As EventArgs) Handles pbxComputerReset.MouseEnter
         pbxComputerReset.Image = My.Resources.reset_h
     End Sub
 
-    Private Sub pbxComputerReset_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub pbxComputerReset_MouseLeave(sender As Object, e As EventArgs) Handles pbxComputerReset.MouseLeave
         pbxComputerReset.Image = My.Resources.reset
     End Sub
 
-    Private Sub pbxComputerReset_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub pbxComputerReset_Paint(sender As Object, e As PaintEventArgs) Handles pbxComputerReset.Paint
         e.Graphics.DrawString("Reset", New Font("Trebuchet MS", 10, FontStyle.Bold), _
         New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
     End Sub
 
-    Private Sub c1flexClassicRestrictionInternetUsage_CellButtonClick(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub c1flexClassicRestrictionInternetUsage_CellButtonClick(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles c1flexClassicRestrictionInternetUsage.CellButtonClick
 
     End Sub
 
-    Private Sub pbxInternetAllowAll_Click(sender As Object, e As EventArgs)
+    Private Sub pbxInternetAllowAll_Click(sender As Object, e As EventArgs) Handles pbxInternetAllowAll.Click
         SetCellBackColor(c1flexClassicRestrictionInternetUsage, Color.LawnGreen)
         ' Moves the selection to the top-left cell without scrolling, dropping the range that was
         ' just coloured.
         c1flexClassicRestrictionInternetUsage.Select(0, 0, False)
     End Sub
 
-    Private Sub pbxInternetAllowAll_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub pbxInternetAllowAll_MouseEnter(sender As Object, e As EventArgs) Handles pbxInternetAllowAll.MouseEnter
         pbxInternetAllowAll.Image = My.Resources.allow_h
     End Sub
 
-    Private Sub pbxInternetAllowAll_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub pbxInternetAllowAll_MouseLeave(sender As Object, e As EventArgs) Handles pbxInternetAllowAll.MouseLeave
         pbxInternetAllowAll.Image = My.Resources.allow
     End Sub
 
-    Private Sub pbxInternetAllowAll_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub pbxInternetAllowAll_Paint(sender As Object, e As PaintEventArgs) Handles pbxInternetAllowAll.Paint
         e.Graphics.DrawString("Allow", New Font("Trebuchet MS", 10, FontStyle.Bold), _
        New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
     End Sub
 
-    Private Sub pbxInternetRestrict_Click(sender As Object, e As EventArgs)
+    Private Sub pbxInternetRestrict_Click(sender As Object, e As EventArgs) Handles pbxInternetRestrict.Click
         SetCellBackColor(c1flexClassicRestrictionInternetUsage, Color.Red)
         c1flexClassicRestrictionInternetUsage.Select(0, 0, False)
     End Sub
 
-    Private Sub pbxInternetRestrict_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub pbxInternetRestrict_MouseEnter(sender As Object, e As EventArgs) Handles pbxInternetRestrict.MouseEnter
         pbxInternetRestrict.Image = My.Resources.restrict_h
     End Sub
 
-    Private Sub pbxInternetRestrict_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub pbxInternetRestrict_MouseLeave(sender As Object, e As EventArgs) Handles pbxInternetRestrict.MouseLeave
         pbxInternetRestrict.Image = My.Resources.restrict
     End Sub
 
-    Private Sub pbxInternetRestrict_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub pbxInternetRestrict_Paint(sender As Object, e As PaintEventArgs) Handles pbxInternetRestrict.Paint
         e.Graphics.DrawString("Restrict", New Font("Trebuchet MS", 10, FontStyle.Bold), _
        New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
     End Sub
-    Private Sub pbxInternetReset_Click(sender As Object, e As EventArgs)
+    Private Sub pbxInternetReset_Click(sender As Object, e As EventArgs) Handles pbxInternetReset.Click
         AdjustRestrictionButtons(False, False, False, "Internet")
     End Sub
 
-    Private Sub pbxInternetReset_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub pbxInternetReset_MouseEnter(sender As Object, e As EventArgs) Handles pbxInternetReset.MouseEnter
         pbxInternetReset.Image = My.Resources.reset_h
     End Sub
 
-    Private Sub pbxInternetReset_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub pbxInternetReset_MouseLeave(sender As Object, e As EventArgs) Handles pbxInternetReset.MouseLeave
         pbxInternetReset.Image = My.Resources.reset
     End Sub
 
-    Private Sub pbxInternetReset_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub pbxInternetReset_Paint(sender As Object, e As PaintEventArgs) Handles pbxInternetReset.Paint
         e.Graphics.DrawString("Reset", New Font("Trebuchet MS", 10, FontStyle.Bold), _
         New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
     End Sub
@@ -402,7 +402,7 @@ Partial Public Class frmEditUser
         ToolTip1.Active = True
     End Sub
 
-    Private Sub c1flexClassicRestrictionInternet_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub c1flexClassicRestrictionInternet_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tcRestrictionInternet.SelectedIndexChanged
         ' Tab indices: 0 overview, 1 computer, 2 internet, 3 programs, 4 web filtering, 5
         ' advanced, 6 temporary passwords.
         If (tcRestrictionInternet.SelectedIndex = 4) Then
@@ -434,14 +434,14 @@ Partial Public Class frmEditUser
 
     End Sub
 
-    Private Sub c1flexClassicRestrictionComputer_Click(sender As Object, e As EventArgs)
+    Private Sub c1flexClassicRestrictionComputer_Click(sender As Object, e As EventArgs) Handles c1flexClassicRestrictionComputer.Click
         Dim _TheFlexGrid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic = CType(sender, C1.Win.C1FlexGrid.Classic.C1FlexGridClassic)
 
         AdjustRestrictionButtons(True, True, True, "Computer")
         _TheFlexGrid = Nothing
     End Sub
 
-    Private Sub c1flexClassicRestrictionInternetUsage_Click(sender As Object, e As EventArgs)
+    Private Sub c1flexClassicRestrictionInternetUsage_Click(sender As Object, e As EventArgs) Handles c1flexClassicRestrictionInternetUsage.Click
         Dim _TheFlexGrid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic = CType(sender, C1.Win.C1FlexGrid.Classic.C1FlexGridClassic)
 
         AdjustRestrictionButtons(True, True, True, "Internet")
@@ -453,7 +453,7 @@ Partial Public Class frmEditUser
     ''' checked acts. The profile hours are cleared before the grid and hour list are rebuilt for
     ''' the new period.
     ''' </summary>
-    Private Sub rbtnInternetPerWeek_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rbtnInternetPerWeek_CheckedChanged(sender As Object, e As EventArgs) Handles rbtnInternetPerWeek.CheckedChanged
         If rbtnInternetPerWeek.Checked = True Then
             gProfileInternetHours = 0
             PopulateFlexGrid(c1flexClassicRestrictionInternetUsage, "Week")
@@ -462,7 +462,7 @@ Partial Public Class frmEditUser
         End If
     End Sub
 
-    Private Sub rbtnInternetPerDay_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rbtnInternetPerDay_CheckedChanged(sender As Object, e As EventArgs) Handles rbtnInternetPerDay.CheckedChanged
         If rbtnInternetPerDay.Checked = True Then
             gProfileInternetHours = 0
             PopulateFlexGrid(c1flexClassicRestrictionInternetUsage, "Day")
@@ -472,11 +472,11 @@ Partial Public Class frmEditUser
     End Sub
 
 
-    Private Sub c1flexClassicRestrictionComputer_EnterCell(sender As Object, e As EventArgs)
+    Private Sub c1flexClassicRestrictionComputer_EnterCell(sender As Object, e As EventArgs) Handles c1flexClassicRestrictionComputer.EnterCell
         AdjustFlexGridCellsOnClick(c1flexClassicRestrictionComputer, "Computer")
     End Sub
 
-    Private Sub c1flexClassicRestrictionInternetUsage_EnterCell(sender As Object, e As EventArgs)
+    Private Sub c1flexClassicRestrictionInternetUsage_EnterCell(sender As Object, e As EventArgs) Handles c1flexClassicRestrictionInternetUsage.EnterCell
         AdjustFlexGridCellsOnClick(c1flexClassicRestrictionInternetUsage, "Internet")
     End Sub
 
@@ -561,7 +561,7 @@ Partial Public Class frmEditUser
     End Sub
 
     'Populate Time and other restriction values of fields on edit when restriction level for user changes
-    Private Sub dgvRestrictionLevel_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvRestrictionLevel_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvRestrictionLevel.CellClick
         ' When dtRestrictionLevel is empty, the table bound to the grid is used instead. Column 0
         ' holds the profile ID.
         If e.RowIndex > -1 Then
@@ -610,16 +610,16 @@ Partial Public Class frmEditUser
         End If
     End Sub
 
-    Private Sub cmbComputerHours_SelectionChangeCommitted(sender As Object, e As EventArgs)
+    Private Sub cmbComputerHours_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbComputerHours.SelectionChangeCommitted
         Call ChangeComputerHours()
     End Sub
 
-    Private Sub cmbInternetHours_SelectionChangeCommitted(sender As Object, e As EventArgs)
+    Private Sub cmbInternetHours_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbInternetHours.SelectionChangeCommitted
         Call ChangeInternetHours()
     End Sub
 #End Region
 
-    Private Sub EntryTheme1_Load(sender As Object, e As EventArgs)
+    Private Sub EntryTheme1_Load(sender As Object, e As EventArgs) Handles EntryTheme1.Load
     End Sub
 
 

@@ -109,7 +109,7 @@ Partial Public Class frmEditUser
             Common.ErrorLog("", Environment.MachineName, Me.Name, "RegistryEntryForInternet", ex.Message)
         End Try
     End Sub
-    Private Sub chkSelectAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkSelectAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSelectAll.CheckedChanged
         Dim i As Integer
         For i = 0 To chklstWindowsPolicy.Items.Count - 1 Step 1
             ' Every item follows the box, so unchecking it clears all items, including ones
@@ -117,7 +117,7 @@ Partial Public Class frmEditUser
             chklstWindowsPolicy.SetItemChecked(i, chkSelectAll.Checked)
         Next
     End Sub
-    Private Sub dgvRestrictionLevel_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs)
+    Private Sub dgvRestrictionLevel_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvRestrictionLevel.CellFormatting
 
         ' Only column 1 of data rows is coloured. The header row has RowIndex -1.
         If (e.RowIndex > -1 And (e.ColumnIndex = 1)) Then
@@ -460,7 +460,7 @@ Partial Public Class frmEditUser
 
 
 
-    Private Sub ChkRestricted_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChkRestricted_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkRestricted.CheckedChanged
 
     End Sub
 

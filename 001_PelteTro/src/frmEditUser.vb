@@ -196,7 +196,7 @@ Partial Public Class frmEditUser
 
     Private Const Dummy As String = "Dummy"
 
-    Dim common As Common
+    Dim common As New Common
     Dim frm As frmUserCreate
 
     Dim cnstSunday As Integer
@@ -211,7 +211,7 @@ Partial Public Class frmEditUser
     Dim strUsrExtensionID As String
     Private ds As DataSet
     Private dtTempPWD As DataTable
-    Private dtRestrictionLevel As DataTable
+    Private dtRestrictionLevel As New DataTable("MstPredefinedProfile")
 
     Dim bProgramPopulation As Boolean
     Private bRegistryHive As Boolean
@@ -219,8 +219,8 @@ Partial Public Class frmEditUser
     Private ProfileID As String
 
     Private bProgramGetAccess As Boolean
-    Private dtUsrProgramAccessMaster As DataTable
-    Private dtUsrProgramAccessMasterByBlocked As DataTable
+    Private dtUsrProgramAccessMaster As New DataTable("UsrProgramAccessMaster")
+    Private dtUsrProgramAccessMasterByBlocked As New DataTable("UsrProgramBlocked")
 
     Private userDefaultApplied As Boolean
     Private old_ProfileID As String

@@ -1,4 +1,3 @@
-Imports System.Data
 Imports System.Runtime.InteropServices
 Imports System.IO
 Imports Microsoft.Win32
