@@ -18,9 +18,9 @@ Partial Public Class frmEditUser
       ' must already show the saved choice when this is called.
       If bAllotment Then
          If bInternet Then
-            strDisplay = "Allotment - " & cmbInternetHours.GetItemText(cmbInternetHours.SelectedItem) & " " & IIf(rbtnInternetPerDay.Checked, rbtnInternetPerDay.Text, rbtnInternetPerWeek.Text) & vbCrLf & strDisplay
+            strDisplay = "Allotment - " & cmbInternetHours.Text & " " & IIf(rbtnInternetPerDay.Checked, rbtnInternetPerDay.Text, rbtnInternetPerWeek.Text) & vbCrLf & strDisplay
          Else
-            strDisplay = "Allotment - " & cmbComputerHours.GetItemText(cmbComputerHours.SelectedItem) & " " & IIf(rbtnComputerPerDay.Checked, rbtnComputerPerDay.Text, rbtnComputerPerWeek.Text) & vbCrLf & strDisplay
+            strDisplay = "Allotment - " & cmbComputerHours.Text & " " & IIf(rbtnComputerPerDay.Checked, rbtnComputerPerDay.Text, rbtnComputerPerWeek.Text) & vbCrLf & strDisplay
          End If
       End If
       Return strDisplay
@@ -157,7 +157,7 @@ Partial Public Class frmEditUser
       ' the combo's name contains "Computer".
       blnComputerHours = cmb.Name.Contains("Computer")
       If blnComputerHours Then
-         If cmb.GetItemText(cmb.SelectedItem) = "" Then
+         If cmb.Text = "" Then
          Else
             ' The current choice is read before the list below is cleared, because Items.Clear
             ' drops the selection. Only the number before the space is kept, so "5 Hours" becomes
@@ -166,7 +166,7 @@ Partial Public Class frmEditUser
          End If
          strDaily_Hours = Common.gProfileComputerHours
       Else
-         If cmb.GetItemText(cmb.SelectedItem) = "" Then
+         If cmb.Text = "" Then
          Else
             Common.gProfileInternetHours = cmb.GetItemText(cmb.SelectedItem).Split(" ")(0)
          End If

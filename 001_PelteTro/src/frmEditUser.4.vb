@@ -412,7 +412,7 @@ Partial Public Class frmEditUser
     End Function
 
     Private Sub ChangeComputerHours()
-        Dim strhr As String = cmbComputerHours.GetItemText(cmbComputerHours.SelectedItem)
+        Dim strhr As String = cmbComputerHours.Text
         Dim strtempshr() As String
 
         ' Only the first space-separated word of the selected text is kept as the hour count. With
@@ -430,7 +430,7 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub ChangeInternetHours()
-        Dim strhr As String = cmbInternetHours.GetItemText(cmbInternetHours.SelectedItem)
+        Dim strhr As String = cmbInternetHours.Text
         Dim strtempshr() As String
         strtempshr = strhr.Split(" ")
 

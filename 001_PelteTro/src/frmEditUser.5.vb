@@ -139,7 +139,7 @@ Partial Public Class frmEditUser
             Dim subdirs As String()
             Dim folder As String
             subdirs = System.IO.Directory.GetDirectories(strParDir)
-            Dim tSplitValue As Char() = {"\"}           'Character to Split Dir Path
+            Dim tSplitValue As Char() = {"\", IO.Path.DirectorySeparatorChar}           'Characters to Split Dir Path
             For Each folder In subdirs
                 strActualDir = folder
                 ' The last path segment is the display name. For example, "...\Start
