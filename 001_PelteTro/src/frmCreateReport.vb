@@ -79,6 +79,7 @@ Public Class frmCreateReport
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim FilePath As String = ""
         Dim sFileName As String = ""
+        Try
         ' The report type's display text picks the output file. Contains is case-sensitive, and
         ' these tests must match the ones in GenerateHTML.
         If cmbType.GetItemText(cmbType.SelectedItem).Contains("Computer") Then
@@ -97,7 +98,6 @@ Public Class frmCreateReport
         End If
         Dim fs As FileStream = System.IO.File.Create(FilePath)
         Dim strmWriter As New StreamWriter(fs)
-        Try
             Dim strHTML As String = GenerateHTML()
             If strHTML = "" Then
                 c.MessageShow_Error("Sorry! No record(s) found for the mentioned criteria.")

@@ -246,7 +246,9 @@ Public Class frmReports
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim strReportPath As String = ""
         Dim strHTMLPath As String = ""
-
+        Dim fstream As FileStream = Nothing
+        Dim strmwriter As StreamWriter = Nothing
+        Try
         ' The type name is matched by substring, in the same order and with the same words as in
         ' GenerateHTML; a type name must contain one of them.
         If strSelectedReportType.Contains("Computer") Then
@@ -265,9 +267,8 @@ Public Class frmReports
         End If
 
         ' File.Create truncates an existing file, so no old content is left behind the new report.
-        Dim fstream As FileStream = File.Create(strReportPath)
-        Dim strmwriter As StreamWriter = New StreamWriter(fstream)
-        Try
+        fstream = File.Create(strReportPath)
+        strmwriter = New StreamWriter(fstream)
             Dim strHtmlReport As String
             strHtmlReport = GenerateHTML(strSelectedReportType, strSelectedReportUser, strSelectedReportFromDate, strSelectedReportToDate)
 
@@ -285,8 +286,8 @@ Public Class frmReports
         Catch exp As Exception
             objCommon.MessageShow_Error(exp.Message)
         Finally
-            strmwriter.Dispose()
-            fstream.Dispose()
+            If strmwriter IsNot Nothing Then strmwriter.Dispose()
+            If fstream IsNot Nothing Then fstream.Dispose()
             GC.Collect()
         End Try
     End Sub
