@@ -15,10 +15,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
-    <DllImport("user32.dll", EntryPoint:="ExitWindowsEx")> Public Shared Function ExitWindowsEx(ByVal uFlags As Integer, ByVal dwReason As Integer) As Integer
-
-    End Function
-
     ''' <summary>
     ''' tvl True blocks and False restores. On "Windows Longhorn" this works through DHCP leases on
     ''' every adapter configuration; otherwise it uses the shell verbs of each network connection.
@@ -217,7 +213,7 @@ Partial Public Class FrmMain
         Try
             ' Shell starts the batch file hidden and returns without waiting for it to finish. A
             ' missing file raises an error that is logged.
-            Shell(Application.StartupPath & "\open.bat", AppWinStyle.Hide)
+            Interaction.Shell(Application.StartupPath & "\open.bat", AppWinStyle.Hide)
         Catch ex As Exception
             Common.ErrorLog("", Environment.MachineName, Me.Name, "UnblockInternet", ex.Message)
         Finally
@@ -227,7 +223,7 @@ Partial Public Class FrmMain
 
     Private Sub BlockInternet()
         Try
-            Shell(Application.StartupPath & "\block.bat", AppWinStyle.Hide)
+            Interaction.Shell(Application.StartupPath & "\block.bat", AppWinStyle.Hide)
         Catch ex As Exception
             Common.ErrorLog("", Environment.MachineName, Me.Name, "BlockInternet", ex.Message)
         Finally

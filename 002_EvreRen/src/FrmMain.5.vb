@@ -207,7 +207,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub AboutChildSafeSolutionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutChildSafeSolutionsToolStripMenuItem.Click
+    Private Sub AboutChildSafeSolutionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutVelraLiaToolStripMenuItem.Click
         Dim frmabt As New frmAbout
         frmabt.ShowDialog()
     End Sub
