@@ -44,14 +44,14 @@ Partial Public Class FrmMain
     Private Sub InsertUsrInternetLogin()
         Dim dtNow As DateTime = Now
         RunSQL("Insert into UsrInternetLogInMaster(UsrAccountID_FK,LogInDate,LogOutDate) values(?,?,?)", username, dtNow, dtNow)
-        MaxUsrInternetTransID = RunSQL("Select Max(UsrInternetTransID) from UsrInternetLogInMaster where UsrAccountID_FK=?", username).Rows(0)(0)
+        MaxUsrInternetTransID = RunSQL("Select Max(UsrTransID) from UsrInternetLogInMaster where UsrAccountID_FK=?", username).Rows(0)(0)
     End Sub
 
     ''' <summary>
     ''' Moves the end of the open browsing session to the present time.
     ''' </summary>
     Private Sub UpdateUsrInternetLogin()
-        RunSQL("Update UsrInternetLogInMaster set LogOutDate=? where UsrInternetTransID=?", Now, MaxUsrInternetTransID)
+        RunSQL("Update UsrInternetLogInMaster set LogOutDate=? where UsrTransID=?", Now, MaxUsrInternetTransID)
     End Sub
 
     ''' <summary>
@@ -65,7 +65,7 @@ Partial Public Class FrmMain
         enumerator.GetUrlHistory(list)
         For Each Visit As STATURL In list
             If Visit.LastVisited > LastHistoryVisit Then
-                RunSQL("Insert into UsrInternetTransactionDetail(UsrAccountID_FK,SiteName,UsedDateTime) values(?,?,?)", username, Left(Visit.URL, 255), Visit.LastVisited)
+                RunSQL("Insert into UsrInternetTransactionDetail(UsrAccountID_FK,SiteName,UsedDateTime) values(?,?,?)", username, Strings.Left(Visit.URL, 255), Visit.LastVisited)
                 If Visit.LastVisited > LastVisit Then LastVisit = Visit.LastVisited
             End If
         Next
