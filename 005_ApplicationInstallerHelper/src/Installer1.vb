@@ -483,6 +483,7 @@ Imports System.Security.Cryptography.X509Certificates
                     ' The running user's hive is already loaded as HKCU and its NTUSER.DAT is
                     ' locked, so only other accounts get their hive loaded and cleaned.
                     If gUserName.ToString.Trim <> Environment.UserName.ToString.Trim Then
+                        bProgramAccess = False : bComputerInternetAccess = False : bLockoutUser = False : bAdvanced = False
 
                         Call GetProgramAccess(gUserName)
                         Call GetComputerInternetAccess(gUserName)
@@ -573,21 +574,20 @@ Imports System.Security.Cryptography.X509Certificates
         Dim currentUserKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine
 
 
-        ' The leading backslash is accepted by OpenSubKey under HKLM.
-        rkPath = "" + "\software\Microsoft\Windows\CurrentVersion\Run"
-        ' The Run value is deleted only when a subkey of the same name exists. If OpenSubKey
-        ' returns Nothing, both helpers return at once.
-        subKey = currentUserKey.OpenSubKey(rkPath + "\EvreRen", True)
+        rkPath = "" + "software\Microsoft\Windows\CurrentVersion\Run"
+        ' The Run entries are values of the Run key. If OpenSubKey returns Nothing, both helpers
+        ' return at once.
+        subKey = currentUserKey.OpenSubKey(rkPath, True)
         DeleteRegistryValue(rkPath, currentUserKey, subKey, True, "EvreRen")
         DeleteRegistryEntry(rkPath, currentUserKey, subKey, True, "EvreRen")
         currentUserKey.Close()
 
-        subKey = currentUserKey.OpenSubKey(rkPath + "\AldeTro", True)
+        subKey = currentUserKey.OpenSubKey(rkPath, True)
         DeleteRegistryValue(rkPath, currentUserKey, subKey, True, "AldeTro")
         DeleteRegistryEntry(rkPath, currentUserKey, subKey, True, "AldeTro")
         currentUserKey.Close()
 
-        subKey = currentUserKey.OpenSubKey(rkPath + "\CSSetDefaultProfile", True)
+        subKey = currentUserKey.OpenSubKey(rkPath, True)
         DeleteRegistryValue(rkPath, currentUserKey, subKey, True, "CSSetDefaultProfile")
         DeleteRegistryEntry(rkPath, currentUserKey, subKey, True, "CSSetDefaultProfile")
         currentUserKey.Close()
@@ -595,7 +595,7 @@ Imports System.Security.Cryptography.X509Certificates
         ' Only this block reports errors to the user. An exception in the Run blocks above goes to
         ' the Catch in GetUsers and is silent.
         Try
-            rkPath = "" + "\software\swb\bwspcs"
+            rkPath = "" + "software\swb\bwspcs"
             subKey = currentUserKey.OpenSubKey(rkPath, True)
             DeleteRegistryValue(rkPath, currentUserKey, subKey, True, "cdreg")
             DeleteRegistryEntry(rkPath, currentUserKey, subKey, True, "cdreg")
@@ -669,7 +669,7 @@ Imports System.Security.Cryptography.X509Certificates
             ' Only rows with IsRestricted = 1 count as an advanced restriction.
             Dim sqlstr As String = "SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(username, "'", "''") & "' and IsRestricted = 1"
 
-            dtAdvancedRestriction = c.CreateDataTable(sqlstr, dtComputerInternetAccess.TableName)
+            dtAdvancedRestriction = c.CreateDataTable(sqlstr, dtAdvancedRestriction.TableName)
 
             If dtAdvancedRestriction.Rows.Count > 0 Then
                 bAdvanced = True
@@ -757,9 +757,9 @@ Imports System.Security.Cryptography.X509Certificates
             If bLockoutUser = True Then
                 '-------------------------------------------------------
                 path = strKeyName.ToString() + "\software\Microsoft\Windows NT\CurrentVersion\Winlogon"
-                SubSubKey = ntuser.OpenSubKey(path + "\Shell", True)
+                SubSubKey = ntuser.OpenSubKey(path, True)
 
-                DeleteRegistryValue(path, ntuser, SubSubKey, bProgramAccess, "Shell")
+                DeleteRegistryValue(path, ntuser, SubSubKey, bLockoutUser, "Shell")
                 DeleteRegistryEntry(path, ntuser, SubSubKey, bProgramAccess, "Shell")
 
             End If

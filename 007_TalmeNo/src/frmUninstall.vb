@@ -324,6 +324,7 @@ Public Class frmUninstall
                 Dim strUsername As String = dtDBUsers.Rows(iCount).Item("UsrLogInName").ToString().Trim()
                 lblStatus.Text = "Removing restriction of user " & strUsername & " (If Any)..."
                 If (strUsername.ToString().Trim() <> System.Environment.UserName.ToString().Trim()) Then
+                    bProgramAccess = False : bComputerInternetAccess = False : bAdvanced = False
                     GetProgramAccess(strUsername)
                     GetComputerInternetAccess(strUsername)
                     GetAdvancedRestriction(strUsername)
@@ -394,7 +395,7 @@ Public Class frmUninstall
     Public Sub GetAdvancedRestriction(ByVal username As String)
         Try
             ' Only rows with IsRestricted = 1 count as an advanced restriction.
-            dtAdvancedRestriction = c.CreateDataTable("SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(username, "'", "''") & "' and IsRestricted = 1", dtComputerInternetAccess.TableName)
+            dtAdvancedRestriction = c.CreateDataTable("SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(username, "'", "''") & "' and IsRestricted = 1", dtAdvancedRestriction.TableName)
             If dtAdvancedRestriction.Rows.Count > 0 Then
                 bAdvanced = True
             End If
