@@ -666,8 +666,8 @@ Imports System.Security.Cryptography.X509Certificates
     Public Sub GetAdvancedRestriction(ByVal username As String)
         Try
 
-            ' Only rows with IsRestricted = 1 count as an advanced restriction.
-            Dim sqlstr As String = "SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(username, "'", "''") & "' and IsRestricted = 1"
+            ' Only rows with IsRestricted = True (-1 in Jet) count as an advanced restriction.
+            Dim sqlstr As String = "SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(username, "'", "''") & "' and IsRestricted = True"
 
             dtAdvancedRestriction = c.CreateDataTable(sqlstr, dtAdvancedRestriction.TableName)
 

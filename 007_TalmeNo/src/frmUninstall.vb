@@ -394,8 +394,8 @@ Public Class frmUninstall
 
     Public Sub GetAdvancedRestriction(ByVal username As String)
         Try
-            ' Only rows with IsRestricted = 1 count as an advanced restriction.
-            dtAdvancedRestriction = c.CreateDataTable("SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(username, "'", "''") & "' and IsRestricted = 1", dtAdvancedRestriction.TableName)
+            ' Only rows with IsRestricted = True (-1 in Jet) count as an advanced restriction.
+            dtAdvancedRestriction = c.CreateDataTable("SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(username, "'", "''") & "' and IsRestricted = True", dtAdvancedRestriction.TableName)
             If dtAdvancedRestriction.Rows.Count > 0 Then
                 bAdvanced = True
             End If
