@@ -134,6 +134,7 @@ Public Class PelteTroStartTests
     Public Sub AddingAccountWritesAccountAndProfileDefaults()
         TestDb.Fresh()
         Const name As String = "pcstestnew"
+        SetAdministrator(True)
         Try
             Using f As New frmUserCreate, boxes As New MessageBoxes
                 f.Show()
