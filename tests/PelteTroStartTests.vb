@@ -14,13 +14,8 @@ Public Class PelteTroStartTests
         Environment.SetEnvironmentVariable("PATH", tools & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
-    Private Class Aborted
-        Inherits Exception
-    End Class
-
     ''' <summary>
-    ''' Answers each message box the code shows (recording its text); with abort the first one is
-    ''' answered by throwing out of it, so that the code after it (an End) does not run.
+    ''' Answers each message box the code shows, recording its text.
     ''' </summary>
     Private Class MessageBoxes
         Implements IDisposable
@@ -28,14 +23,13 @@ Public Class PelteTroStartTests
         Public Answer As DialogResult = DialogResult.OK
         Private ReadOnly timer As New Timer With {.Interval = 100}
 
-        Public Sub New(Optional ByVal abort As Boolean = False)
+        Public Sub New()
             AddHandler timer.Tick,
                 Sub()
                     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                         If f.GetType().Name = "MessageBoxForm" Then
                             Texts.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                             f.DialogResult = Answer
-                            If abort Then timer.Stop() : Throw New Aborted
                         End If
                     Next
                 End Sub
@@ -88,16 +82,34 @@ Public Class PelteTroStartTests
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Function
 
+    ''' <summary>
+    ''' The text of the message box that the start shows, if any. The start runs on a thread of its own that is
+    ''' aborted while the message shows, so the End that follows a refusal never runs in the test host.
+    ''' </summary>
+    Private Shared Function MessageOfStart() As String
+        Dim shown As String = Nothing
+        Dim starter As New Threading.Thread(Sub() Start())
+        starter.Start()
+        Dim limit As Date = Now.AddSeconds(20)
+        Do While shown Is Nothing AndAlso starter.IsAlive AndAlso Now < limit
+            Threading.Thread.Sleep(50)
+            Try
+                Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                If box IsNot Nothing Then shown = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+        starter.Abort()
+        starter.Join()
+        Return shown
+    End Function
+
     <Fact>
     Public Sub StartRefusesNonAdministratorAndLetsAdministratorReachSplash()
         TestDb.Fresh()
         Try
             SetAdministrator(False)
-            Using boxes As New MessageBoxes(abort:=True)
-                Dim ex As TargetInvocationException = Assert.Throws(Of TargetInvocationException)(Sub() Start())
-                Assert.IsType(Of Aborted)(ex.InnerException)
-                Assert.Contains("is not a Child Safe Parental Control Administrator", Assert.Single(boxes.Texts))
-            End Using
+            Assert.Contains("is not a Child Safe Parental Control Administrator", MessageOfStart())
 
             SetAdministrator(True)
             EvleVel.Common.gWarningNotificationType = ""
