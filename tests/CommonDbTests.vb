@@ -101,10 +101,10 @@ Public Class CommonDbTests
     <Fact>
     Public Sub ReportSumsSessionsPerDay()
         Dim c As EvleVel.Common = TestDb.Fresh()
-        TestDb.Exec("Insert into UsrLogInMaster(UsrAccountID_FK,LogInDate,LogOutDate)values('kid',#14-Dec-2026 09:00:00 AM#,#14-Dec-2026 10:12:00 AM#)")
-        TestDb.Exec("Insert into UsrLogInMaster(UsrAccountID_FK,LogInDate,LogOutDate)values('kid',#12/14/2026 13:00:00#,#12/14/2026 13:30:15#)")
-        TestDb.Exec("Insert into UsrLogInMaster(UsrAccountID_FK,LogInDate,LogOutDate)values('kid',#12/15/2026 23:00:00#,#12/15/2026 23:45:00#)")
-        TestDb.Exec("Insert into UsrLogInMaster(UsrAccountID_FK,LogInDate,LogOutDate)values('other',#12/14/2026 13:00:00#,#12/14/2026 18:00:00#)")
+        For Each row As String In {"'kid',#14-Dec-2026 09:00:00 AM#,#14-Dec-2026 10:12:00 AM#", "'kid',#12/14/2026 13:00:00#,#12/14/2026 13:30:15#",
+                                   "'kid',#12/15/2026 23:00:00#,#12/15/2026 23:45:00#", "'other',#12/14/2026 13:00:00#,#12/14/2026 18:00:00#"}
+            TestDb.Exec("Insert into UsrLogInMaster(UsrAccountID_FK,LogInDate,LogOutDate)values(" & row & ")")
+        Next
         ' frmReports' summary of the Computer report
         Dim strSQL As String = "Select format(LogInDate,'dd/mm/yyyy') as UsedDate, format(sum(LogOutDate-LogInDate),'hh:mm:ss') as UsedTime From UsrLogInMaster "
         strSQL = strSQL & "group by UsrAccountID_FK,format(LogInDate,'dd/mm/yyyy') having(UsrAccountID_FK) = 'kid'"
