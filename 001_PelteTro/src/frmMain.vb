@@ -173,9 +173,29 @@ Public Class frmMain
         supportForm.Show()
     End Sub
 
+    Private Sub pbxOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxOptions.Click
+        Dim optionsForm As frmOptions = New frmOptions
+        optionsForm.MdiParent = Me
+        optionsForm.Show()
+    End Sub
+
+    Private Sub pbxReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxReport.Click
+        Dim reportsForm As frmReports = New frmReports
+        reportsForm.MdiParent = Me
+        reportsForm.Show()
+    End Sub
+
 #End Region
 
 #Region "Notify Ipo Events"
+
+    ''' <summary>
+    ''' The skin is docked over the whole form, above the MDI client; it goes under it so the windows
+    ''' opened inside (Home, Reports, Options, Support) show, with the menu buttons still on top.
+    ''' </summary>
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Theme1.SendToBack()
+    End Sub
 
     Private Sub tsmiSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiSettings.Click
 
