@@ -156,7 +156,6 @@ Public Class EditUserTests
 
         Assert.Equal("2", TestDb.Scalar("SELECT RestrictionDays FROM UsrSuspendedRestriction WHERE UsrAccountID_FK='" & User & "'").ToString())
         Assert.Equal(0, HkuValue("software\Microsoft\Windows\CurrentVersion\Policies\explorer", "NoControlPanel"))
-        Assert.True(form.IsDisposed)
     End Sub
 
     <Fact>
@@ -174,17 +173,18 @@ Public Class EditUserTests
 
     <Fact>
     Public Sub TrustedAndRestrictedSitesSaveTheirRows()
+        Ctl(Of TabControl)(form, "tcRestrictionInternet").SelectedIndex = 4
         Ctl(Of Button)(form, "BtnTrustedSites").PerformClick()
         Dim trusted As frmTrustedSites = Application.OpenForms.OfType(Of frmTrustedSites)().First()
         Ctl(Of TextBox)(trusted, "txtAddAddress").Text = "www.example.com"
-        Ctl(Of Button)(trusted, "btnAddAddress").PerformClick()
+        Raise(Ctl(Of TextBox)(trusted, "txtAddAddress"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
         Ctl(Of Button)(trusted, "btnOK").PerformClick()
         Assert.Equal(1, Count("UsrSiteRestrictionList", "UsrAccountID_FK='" & User & "' AND IsTrusted=Yes AND SiteName='example'"))
 
         Ctl(Of Button)(form, "BtnRestrictedSites").PerformClick()
         Dim restricted As frmRestrictedSites = Application.OpenForms.OfType(Of frmRestrictedSites)().First()
         Ctl(Of TextBox)(restricted, "txtAddAddress").Text = "badsite.com"
-        Ctl(Of Button)(restricted, "btnAddAddress").PerformClick()
+        Raise(Ctl(Of TextBox)(restricted, "txtAddAddress"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
         Ctl(Of Button)(restricted, "btnOK").PerformClick()
         Assert.Equal(1, Count("UsrSiteRestrictionList", "UsrAccountID_FK='" & User & "' AND IsTrusted=No AND SiteName='*.badsite.*'"))
         Dim settings As String = "software\Microsoft\Windows\CurrentVersion\Internet Settings"

@@ -453,12 +453,12 @@ Public Class frmRestrictedSites
         ' error set by the call.
         If ErrorNumber = 0 Then Throw New System.ComponentModel.Win32Exception()
 
-        ErrorNumber = LookupPrivilegeValue(vbNullString, _
+        ErrorNumber = LookupPrivilegeValue("", _
                       SE_RESTORE_NAME, _
                       RestoreLuid)
         If ErrorNumber = 0 Then Throw New System.ComponentModel.Win32Exception()
 
-        ErrorNumber = LookupPrivilegeValue(vbNullString, _
+        ErrorNumber = LookupPrivilegeValue("", _
                       SE_BACKUP_NAME, _
                       BackupLuid)
         If ErrorNumber = 0 Then Throw New System.ComponentModel.Win32Exception()
