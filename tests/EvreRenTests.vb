@@ -188,4 +188,16 @@ Public Class EvreRenTests
         Assert.Equal(0, Setting("ProxyEnable"))
     End Sub
 
+    <Fact>
+    Public Sub SessionEnd_ClosesTheDatabase()
+        Schedule(24, 0, 24, 0, 48)
+        Start()
+        Tick(10)
+        Dim Db As EvleVel.Common = GetType(FrmMain).GetField("common", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Agent)
+        Assert.Equal(ConnectionState.Open, Db.conn.State)
+        ' WM_QUERYENDSESSION, as Windows asks before the session ends.
+        GetType(FrmMain).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Agent, {Message.Create(Agent.Handle, 17, IntPtr.Zero, IntPtr.Zero)})
+        Assert.Equal(ConnectionState.Closed, Db.conn.State)
+    End Sub
+
 End Class
