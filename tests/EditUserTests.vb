@@ -54,16 +54,18 @@ Public Class EditUserTests
         Raise(grid, "OnClick", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Runs act on the dialog T once it is open (it is shown modally by the button).</summary>
-    Private Sub WhenOpen(Of T As Form)(ByVal act As Action(Of T))
+    ''' <summary>Clicks the button that opens dialog T modally; once T is open, picks the period and submits.</summary>
+    Private Sub SubmitDialog(Of T As Form)(ByVal button As String, ByVal combo As String, ByVal index As Integer)
         Dim tm As New Timer With {.Interval = 50}
         AddHandler tm.Tick, Sub()
-                                Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                If f Is Nothing OrElse Not f.Visible Then Return
+                                Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                If d Is Nothing OrElse Not d.Visible Then Return
                                 tm.Stop()
-                                act(f)
+                                Ctl(Of ComboBox)(d, combo).SelectedIndex = index
+                                Raise(Ctl(Of PictureBox)(d, "pbxOK"), "OnClick", EventArgs.Empty)
                             End Sub
         tm.Start()
+        Ctl(Of Button)(form, button).PerformClick()
     End Sub
 
     Private Sub Pump(ByVal until As Func(Of Boolean))
@@ -148,11 +150,7 @@ Public Class EditUserTests
     <Fact>
     Public Sub SuspendSavesTheRowAndLiftsThePolicies()
         TestDb.Exec("INSERT INTO UsrWindowsConfigRestriction(UsrAccountID_FK,WindowsPolicyID_FK,IsRestricted) VALUES('" & User & "',1,True)")
-        WhenOpen(Of frmSuspendRestrictions)(Sub(d)
-                                                Ctl(Of ComboBox)(d, "cmbRestrictedDays").SelectedIndex = 2
-                                                Raise(Ctl(Of PictureBox)(d, "pbxOK"), "OnClick", EventArgs.Empty)
-                                            End Sub)
-        Ctl(Of Button)(form, "btnSuspendRestrictions").PerformClick()
+        SubmitDialog(Of frmSuspendRestrictions)("btnSuspendRestrictions", "cmbRestrictedDays", 2)
 
         Assert.Equal("2", TestDb.Scalar("SELECT RestrictionDays FROM UsrSuspendedRestriction WHERE UsrAccountID_FK='" & User & "'").ToString())
         Assert.Equal(0, HkuValue("software\Microsoft\Windows\CurrentVersion\Policies\explorer", "NoControlPanel"))
@@ -160,11 +158,7 @@ Public Class EditUserTests
 
     <Fact>
     Public Sub LockOutSavesTheRowScriptAndShell()
-        WhenOpen(Of frmLockOutUser)(Sub(d)
-                                        Ctl(Of ComboBox)(d, "cmbLockoutUserDays").SelectedIndex = 3
-                                        Raise(Ctl(Of PictureBox)(d, "pbxOK"), "OnClick", EventArgs.Empty)
-                                    End Sub)
-        Ctl(Of Button)(form, "btnLockoutUser").PerformClick()
+        SubmitDialog(Of frmLockOutUser)("btnLockoutUser", "cmbLockoutUserDays", 3)
 
         Assert.Equal("3", TestDb.Scalar("SELECT LockDays FROM UsrLockOut WHERE UsrAccountID_FK='" & User & "'").ToString())
         Assert.Contains("WshNetwork.UserName = """ & User & """", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "LockoutUser.vbs")))
