@@ -12,11 +12,14 @@ Public Class EditUserTests
     Private Const User As String = "edituser_kid"
     Private ReadOnly dismisser As New Timer With {.Interval = 100}
     Private form As frmEditUser
+    Private ReadOnly path As String = Environment.GetEnvironmentVariable("PATH")
 
     Public Sub New()
         TestDb.Fresh()
         TestDb.Exec("INSERT INTO UsrAccountMaster(UsrLogInName,UsrProfileID_FK,BlockWebSearch,EnableSafeSearch,DefaultApplied) VALUES('" & User & "',2,NULL,NULL,'N')")
         Environment.SetEnvironmentVariable("SystemDrive", "/")
+        ' net.exe / cmd.exe are the stand-ins in stubs/bin
+        Environment.SetEnvironmentVariable("PATH", IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "stubs", "bin")) & IO.Path.PathSeparator & path)
         Dim menu As String = IO.Path.Combine(Application.StartupPath, "AllUsers")
         IO.Directory.CreateDirectory(IO.Path.Combine(menu, "Start Menu", "Programs", "Games"))
         Environment.SetEnvironmentVariable("ALLUSERSPROFILE", menu)
@@ -36,6 +39,7 @@ Public Class EditUserTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         dismisser.Stop()
+        Environment.SetEnvironmentVariable("PATH", path)
         If Not form.IsDisposed Then form.Dispose()
     End Sub
 
