@@ -10,6 +10,9 @@ Public Class EditUserTests
     Implements IDisposable
 
     Private Const User As String = "edituser_kid"
+    Private Const Explorer As String = "software\Microsoft\Windows\CurrentVersion\Policies\explorer"
+    Private Const Winlogon As String = "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Winlogon"
+    Private Const Settings As String = "software\Microsoft\Windows\CurrentVersion\Internet Settings"
     Private ReadOnly dismisser As New Timer With {.Interval = 100}
     Private form As frmEditUser
     Private ReadOnly path As String = Environment.GetEnvironmentVariable("PATH")
@@ -23,7 +26,12 @@ Public Class EditUserTests
         Dim menu As String = IO.Path.Combine(Application.StartupPath, "AllUsers")
         IO.Directory.CreateDirectory(IO.Path.Combine(menu, "Start Menu", "Programs", "Games"))
         Environment.SetEnvironmentVariable("ALLUSERSPROFILE", menu)
-        Registry.Users.DeleteSubKeyTree(User, False)
+        ' the values the tests read start absent (keys stay: Mono keeps open key handlers of this process)
+        For Each kv As String In {Explorer & "|NoControlPanel", Winlogon & "|Shell", Settings & "|ProxyEnable", Settings & "|ProxyOverride"}
+            Using k As RegistryKey = Registry.Users.OpenSubKey(User & "\" & kv.Split("|"c)(0), True)
+                If k IsNot Nothing Then k.DeleteValue(kv.Split("|"c)(1), False)
+            End Using
+        Next
         Common.gUserName = User : Common.gDisplayName = User : Common.gProfileID = "2" : Common.gUserType = "Users"
         ' Every message box the jobs show is answered Yes/OK, as the user would.
         AddHandler dismisser.Tick, Sub()
@@ -134,7 +142,7 @@ Public Class EditUserTests
         Assert.True(Count("UsrProgramAccessMaster", "UsrAccountID_FK='" & User & "'") > 0)
         Assert.True(Count("TrnWebFilterCategory", "UserID_FK='" & User & "'") > 0)
         Assert.Equal("True", TestDb.Scalar("SELECT IsRestricted FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK='" & User & "' AND WindowsPolicyID_FK=1").ToString())
-        Assert.Equal(1, HkuValue("software\Microsoft\Windows\CurrentVersion\Policies\explorer", "NoControlPanel"))
+        Assert.Equal(1, HkuValue(Explorer, "NoControlPanel"))
         Assert.Equal("N", TestDb.Scalar("SELECT DefaultApplied FROM UsrAccountMaster WHERE UsrLogInName='" & User & "'"))
     End Sub
 
@@ -148,7 +156,7 @@ Public Class EditUserTests
         Assert.Equal("Y", TestDb.Scalar("SELECT DefaultApplied FROM UsrAccountMaster WHERE UsrLogInName='" & User & "' AND UsrProfileID_FK=1"))
         Assert.Equal(Count("MstDefaultWebFiltering", "ForChild='Y'"), Count("TrnWebFilterCategory", "UserID_FK='" & User & "'"))
         Assert.Equal(Count("MstDefaultAdvancedRestriction", "ForChild='Y'"), Count("UsrWindowsConfigRestriction", where))
-        Assert.Equal(1, HkuValue("software\Microsoft\Windows\CurrentVersion\Policies\explorer", "NoControlPanel"))
+        Assert.Equal(1, HkuValue(Explorer, "NoControlPanel"))
     End Sub
 
     <Fact>
@@ -157,7 +165,7 @@ Public Class EditUserTests
         SubmitDialog(Of frmSuspendRestrictions)("btnSuspendRestrictions", "cmbRestrictedDays", 2)
 
         Assert.Equal("2", TestDb.Scalar("SELECT RestrictionDays FROM UsrSuspendedRestriction WHERE UsrAccountID_FK='" & User & "'").ToString())
-        Assert.Equal(0, HkuValue("software\Microsoft\Windows\CurrentVersion\Policies\explorer", "NoControlPanel"))
+        Assert.Equal(0, HkuValue(Explorer, "NoControlPanel"))
     End Sub
 
     <Fact>
@@ -166,7 +174,7 @@ Public Class EditUserTests
 
         Assert.Equal("3", TestDb.Scalar("SELECT LockDays FROM UsrLockOut WHERE UsrAccountID_FK='" & User & "'").ToString())
         Assert.Contains("WshNetwork.UserName = """ & User & """", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "LockoutUser.vbs")))
-        Assert.Contains("LockoutUser.vbs", CStr(HkuValue("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Winlogon", "Shell")))
+        Assert.Contains("LockoutUser.vbs", CStr(HkuValue(Winlogon, "Shell")))
     End Sub
 
     <Fact>
@@ -185,9 +193,8 @@ Public Class EditUserTests
         Raise(Ctl(Of TextBox)(restricted, "txtAddAddress"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
         Ctl(Of Button)(restricted, "btnOK").PerformClick()
         Assert.Equal(1, Count("UsrSiteRestrictionList", "UsrAccountID_FK='" & User & "' AND IsTrusted=No AND SiteName='*.badsite.*'"))
-        Dim settings As String = "software\Microsoft\Windows\CurrentVersion\Internet Settings"
-        Assert.Equal(1, HkuValue(settings, "ProxyEnable"))
-        Assert.EndsWith("*.badsite.*;", CStr(HkuValue(settings, "ProxyOverride")))
+        Assert.Equal(1, HkuValue(Settings, "ProxyEnable"))
+        Assert.EndsWith("*.badsite.*;", CStr(HkuValue(Settings, "ProxyOverride")))
     End Sub
 
     <Fact>
