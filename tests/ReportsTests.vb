@@ -78,34 +78,40 @@ Public Class ReportsTests
     <Fact>
     Public Sub ScheduleAddedIsListedViewedAndRemoved()
         Fresh()
-        Using boxes As New Boxes(DialogResult.Yes)
-            Dim add As New PelteTro.frmAddReport()
-            add.Show()
-            Pick(Ctl(Of ComboBox)(add, "cmbUsers"), "kid")
-            Pick(Ctl(Of ComboBox)(add, "cmbType"), "Computer")
-            Pick(Ctl(Of ComboBox)(add, "cmbFrequency"), "Monthly")
-            Ctl(Of Button)(add, "btnOK").PerformClick()
+        Using rep As New PelteTro.frmReports(), boxes As New Boxes(DialogResult.Yes), tmr As New Timer With {.Interval = 100}
+            rep.Show()
+            ' Add Scheduled Report shows frmAddReport modally: it is filled in while ShowDialog runs.
+            AddHandler tmr.Tick, Sub()
+                                     Dim add = Application.OpenForms.OfType(Of PelteTro.frmAddReport)().FirstOrDefault(Function(f) f.Visible)
+                                     If add Is Nothing Then Return
+                                     tmr.Stop()
+                                     Pick(Ctl(Of ComboBox)(add, "cmbUsers"), "kid")
+                                     Pick(Ctl(Of ComboBox)(add, "cmbType"), "Computer")
+                                     Pick(Ctl(Of ComboBox)(add, "cmbFrequency"), "Monthly")
+                                     Ctl(Of Button)(add, "btnOK").PerformClick()
+                                 End Sub
+            tmr.Start()
+            Raise(Ctl(Of PictureBox)(rep, "pbxAddReport"), "OnClick", EventArgs.Empty)
             Assert.Equal({"Report Added Successfully!"}, boxes.Texts)
+            Assert.True(rep.Enabled)
 
-            Using rep As New PelteTro.frmReports()
-                rep.Show()
-                Dim grid = Ctl(Of DataGridView)(rep, "dgvScheduledReports")
-                Assert.Equal(1, grid.Rows.Count)
-                Assert.Equal({"kid", "Monthly", Now.AddDays(-30).ToString("dd MMM yyyy"), Now.ToString("dd MMM yyyy")},
-                             {"Account", "Frequency", "Start Date", "End Date"}.Select(Function(n) grid.Rows(0).Cells(n).Value.ToString()))
+            Raise(rep, "OnActivated", EventArgs.Empty)
+            Dim grid = Ctl(Of DataGridView)(rep, "dgvScheduledReports")
+            Assert.Equal(1, grid.Rows.Count)
+            Assert.Equal({"kid", "Monthly", Now.AddDays(-30).ToString("dd MMM yyyy"), Now.ToString("dd MMM yyyy")},
+                         {"Account", "Frequency", "Start Date", "End Date"}.Select(Function(n) grid.Rows(0).Cells(n).Value.ToString()))
 
-                grid.CurrentCell = grid.Rows(0).Cells(0)
-                Raise(grid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
-                Dim menu = Field(Of ContextMenuStrip)(rep, "_cmsGrid")
-                Dim view = menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Name = "tsmiViewReport")
-                view.Select()
-                Raise(menu, "OnItemClicked", New ToolStripItemClickedEventArgs(view))
-                Assert.Contains("01:30:00", IO.File.ReadAllText(Report("C")))
+            grid.CurrentCell = grid.Rows(0).Cells(0)
+            Raise(grid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
+            Dim menu = Field(Of ContextMenuStrip)(rep, "_cmsGrid")
+            Dim view = menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Name = "tsmiViewReport")
+            view.Select()
+            Raise(menu, "OnItemClicked", New ToolStripItemClickedEventArgs(view))
+            Assert.Contains("01:30:00", IO.File.ReadAllText(Report("C")))
 
-                Raise(Ctl(Of PictureBox)(rep, "pbxRemoveReport"), "OnClick", EventArgs.Empty)
-                Assert.Equal(0, grid.Rows.Count)
-                Assert.Equal(0, CInt(TestDb.Scalar("SELECT count(*) FROM UsrReportSchedule")))
-            End Using
+            Raise(Ctl(Of PictureBox)(rep, "pbxRemoveReport"), "OnClick", EventArgs.Empty)
+            Assert.Equal(0, grid.Rows.Count)
+            Assert.Equal(0, CInt(TestDb.Scalar("SELECT count(*) FROM UsrReportSchedule")))
         End Using
     End Sub
 

@@ -108,7 +108,7 @@ Public Class frmAddReport
 
 #Region "Buttons"
     Private Sub btnCancel_Click(sender As System.Object, e As System.EventArgs) Handles btnCancel.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
         Try
@@ -136,7 +136,7 @@ Public Class frmAddReport
             GC.Collect()
             ' The form closes in every case, so after a failure the user must reopen it and enter
             ' everything again.
-            Me.Dispose()
+            Me.Close()
         End Try
     End Sub
 #End Region

@@ -74,7 +74,7 @@ Public Class frmCreateReport
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         frmReports.bPopulate = False
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim FilePath As String = ""
@@ -114,9 +114,9 @@ Public Class frmCreateReport
             c.MessageShow_Error(ex.Message)
         Finally
             GC.Collect()
-            ' The form is disposed in every case (report shown, nothing found, or error), so each
+            ' The form is closed in every case (report shown, nothing found, or error), so each
             ' instance produces at most one report.
-            Me.Dispose()
+            Me.Close()
         End Try
     End Sub
     ''' <summary>
