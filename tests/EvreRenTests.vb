@@ -16,15 +16,18 @@ Public Class EvreRenTests
     Private ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "evreren-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly User As String = Environment.UserName
     Private ReadOnly Dialogs As New List(Of String)
+    ''' <summary>The account's AppData, its local AppData and the stand-ins' log, in Home.</summary>
+    Private Shared ReadOnly Folders As New Dictionary(Of String, String) From {
+        {"XDG_CONFIG_HOME", "config"}, {"XDG_DATA_HOME", "data"}, {"WINDOWS_HOST_LOG", "host.log"}}
     Private Agent As FrmMain
     Private ReadOnly WasAdministrator As Boolean
     Private Browser As Process
 
     Public Sub New()
         Directory.CreateDirectory(Home)
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Home, "config"))
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Home, "data"))
-        Environment.SetEnvironmentVariable("WINDOWS_HOST_LOG", Path.Combine(Home, "host.log"))
+        For Each Variable As KeyValuePair(Of String, String) In Folders
+            Environment.SetEnvironmentVariable(Variable.Key, Path.Combine(Home, Variable.Value))
+        Next
         ' Windows keeps this key in every profile.
         Registry.CurrentUser.DeleteSubKeyTree(IESettings, False)
         Registry.CurrentUser.CreateSubKey(IESettings).Close()
@@ -40,7 +43,10 @@ Public Class EvreRenTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If Agent IsNot Nothing Then Agent.Close() : Agent.Dispose()
         If WasAdministrator Then Run("gpasswd", "-a " & User & " Administrators")
-        If Browser IsNot Nothing AndAlso Not Browser.HasExited Then Browser.Kill()
+        If Browser IsNot Nothing AndAlso Not Browser.HasExited Then Browser.Kill() : Browser.WaitForExit()
+        For Each Variable As KeyValuePair(Of String, String) In Folders
+            Environment.SetEnvironmentVariable(Variable.Key, Nothing)
+        Next
         Directory.Delete(Home, True)
     End Sub
 
