@@ -73,18 +73,19 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Records the programs started since the agent started in UsrProgramTransactionDetail: one row
-    ''' per program, from its first start; each pass moves its end to the present time while it runs.
+    ''' Records the programs of this session started since the agent started in UsrProgramTransactionDetail:
+    ''' one row per program, from its first start; each pass moves its end to the present time while it runs.
     ''' </summary>
     Private Sub GetProcess()
-        Dim SessionStart As DateTime = Process.GetCurrentProcess().StartTime
+        Dim Agent As Process = Process.GetCurrentProcess()
+        Dim SessionStart As DateTime = Agent.StartTime
         ' Whole seconds, as the database keeps them.
         SessionStart = SessionStart.Date.AddSeconds(Int(SessionStart.TimeOfDay.TotalSeconds))
         Dim dtRecorded As DataTable = RunSQL("Select ProgramName from UsrProgramTransactionDetail where UsrAccountID_FK=? and StartDateTime>=?", username, SessionStart)
         Dim Programs As New Dictionary(Of String, DateTime)
         For Each p As Process In Process.GetProcesses()
             Try
-                If p.StartTime >= SessionStart AndAlso (Not Programs.ContainsKey(p.ProcessName) OrElse p.StartTime < Programs(p.ProcessName)) Then
+                If p.SessionId = Agent.SessionId AndAlso p.StartTime >= SessionStart AndAlso (Not Programs.ContainsKey(p.ProcessName) OrElse p.StartTime < Programs(p.ProcessName)) Then
                     Programs(p.ProcessName) = p.StartTime
                 End If
             Catch ex As Exception
