@@ -200,7 +200,7 @@ Public Class frmLockOutUser
     End Sub
     Private Sub pbxCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxCancel.Click
         ' Cancel closes the dialog without saving.
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub pbxOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.Click
         Try
@@ -230,8 +230,8 @@ Public Class frmLockOutUser
         Catch ex As Exception
             objCommon.MessageShow_Error(ex.Message)
         Finally
-            ' The dialog is disposed after every outcome, including the rejected date.
-            Me.Dispose()
+            ' The dialog closes after every outcome, including the rejected date.
+            Me.Close()
             GC.Collect()
         End Try
 

@@ -155,7 +155,7 @@ Handles pbxCancel.Paint
 
 
     Private Sub pbxCancel_Click(sender As Object, e As EventArgs) Handles pbxCancel.Click
-        Dispose()
+        Close()
     End Sub
 
     Private Sub pbxOK_Click(sender As Object, e As EventArgs) Handles pbxOK.Click
@@ -191,7 +191,7 @@ Handles pbxCancel.Paint
             objCommon.MessageShow_Error(ex.Message)
         Finally
             ' The form closes on every path, including after a refused date or an error.
-            Dispose()
+            Close()
             GC.Collect()
 
         End Try
