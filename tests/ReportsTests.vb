@@ -94,8 +94,6 @@ Public Class ReportsTests
             Raise(Ctl(Of PictureBox)(rep, "pbxAddReport"), "OnClick", EventArgs.Empty)
             Assert.Equal({"Report Added Successfully!"}, boxes.Texts)
             Assert.True(rep.Enabled)
-
-            Raise(rep, "OnActivated", EventArgs.Empty)
             Dim grid = Ctl(Of DataGridView)(rep, "dgvScheduledReports")
             Assert.Equal(1, grid.Rows.Count)
             Assert.Equal({"kid", "Monthly", Now.AddDays(-30).ToString("dd MMM yyyy"), Now.ToString("dd MMM yyyy")},

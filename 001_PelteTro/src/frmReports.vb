@@ -116,6 +116,8 @@ Public Class frmReports
         Try
             Dim frmAddRpt As New frmAddReport
             frmAddRpt.ShowDialog()
+            ' Shown inside the main window, this form gets no Activated when the dialog closes.
+            frmReports_Activated(sender, e)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
