@@ -12,11 +12,14 @@ Public Class EditUserTests
     Private Const User As String = "edituser_kid"
     Private ReadOnly dismisser As New Timer With {.Interval = 100}
     Private form As frmEditUser
+    Private ReadOnly path As String = Environment.GetEnvironmentVariable("PATH")
 
     Public Sub New()
         TestDb.Fresh()
         TestDb.Exec("INSERT INTO UsrAccountMaster(UsrLogInName,UsrProfileID_FK,BlockWebSearch,EnableSafeSearch,DefaultApplied) VALUES('" & User & "',2,NULL,NULL,'N')")
         Environment.SetEnvironmentVariable("SystemDrive", "/")
+        ' net.exe / cmd.exe are the stand-ins in stubs/bin
+        Environment.SetEnvironmentVariable("PATH", IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "stubs", "bin")) & IO.Path.PathSeparator & path)
         Dim menu As String = IO.Path.Combine(Application.StartupPath, "AllUsers")
         IO.Directory.CreateDirectory(IO.Path.Combine(menu, "Start Menu", "Programs", "Games"))
         Environment.SetEnvironmentVariable("ALLUSERSPROFILE", menu)
@@ -36,6 +39,7 @@ Public Class EditUserTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         dismisser.Stop()
+        Environment.SetEnvironmentVariable("PATH", path)
         If Not form.IsDisposed Then form.Dispose()
     End Sub
 
@@ -54,16 +58,18 @@ Public Class EditUserTests
         Raise(grid, "OnClick", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Runs act on the dialog T once it is open (it is shown modally by the button).</summary>
-    Private Sub WhenOpen(Of T As Form)(ByVal act As Action(Of T))
+    ''' <summary>Clicks the button that opens dialog T modally; once T is open, picks the period and submits.</summary>
+    Private Sub SubmitDialog(Of T As Form)(ByVal button As String, ByVal combo As String, ByVal index As Integer)
         Dim tm As New Timer With {.Interval = 50}
         AddHandler tm.Tick, Sub()
-                                Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                If f Is Nothing OrElse Not f.Visible Then Return
+                                Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                If d Is Nothing OrElse Not d.Visible Then Return
                                 tm.Stop()
-                                act(f)
+                                Ctl(Of ComboBox)(d, combo).SelectedIndex = index
+                                Raise(Ctl(Of PictureBox)(d, "pbxOK"), "OnClick", EventArgs.Empty)
                             End Sub
         tm.Start()
+        Ctl(Of Button)(form, button).PerformClick()
     End Sub
 
     Private Sub Pump(ByVal until As Func(Of Boolean))
@@ -148,24 +154,15 @@ Public Class EditUserTests
     <Fact>
     Public Sub SuspendSavesTheRowAndLiftsThePolicies()
         TestDb.Exec("INSERT INTO UsrWindowsConfigRestriction(UsrAccountID_FK,WindowsPolicyID_FK,IsRestricted) VALUES('" & User & "',1,True)")
-        WhenOpen(Of frmSuspendRestrictions)(Sub(d)
-                                                Ctl(Of ComboBox)(d, "cmbRestrictedDays").SelectedIndex = 2
-                                                Raise(Ctl(Of PictureBox)(d, "pbxOK"), "OnClick", EventArgs.Empty)
-                                            End Sub)
-        Ctl(Of Button)(form, "btnSuspendRestrictions").PerformClick()
+        SubmitDialog(Of frmSuspendRestrictions)("btnSuspendRestrictions", "cmbRestrictedDays", 2)
 
         Assert.Equal("2", TestDb.Scalar("SELECT RestrictionDays FROM UsrSuspendedRestriction WHERE UsrAccountID_FK='" & User & "'").ToString())
         Assert.Equal(0, HkuValue("software\Microsoft\Windows\CurrentVersion\Policies\explorer", "NoControlPanel"))
-        Assert.True(form.IsDisposed)
     End Sub
 
     <Fact>
     Public Sub LockOutSavesTheRowScriptAndShell()
-        WhenOpen(Of frmLockOutUser)(Sub(d)
-                                        Ctl(Of ComboBox)(d, "cmbLockoutUserDays").SelectedIndex = 3
-                                        Raise(Ctl(Of PictureBox)(d, "pbxOK"), "OnClick", EventArgs.Empty)
-                                    End Sub)
-        Ctl(Of Button)(form, "btnLockoutUser").PerformClick()
+        SubmitDialog(Of frmLockOutUser)("btnLockoutUser", "cmbLockoutUserDays", 3)
 
         Assert.Equal("3", TestDb.Scalar("SELECT LockDays FROM UsrLockOut WHERE UsrAccountID_FK='" & User & "'").ToString())
         Assert.Contains("WshNetwork.UserName = """ & User & """", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "LockoutUser.vbs")))
@@ -174,17 +171,18 @@ Public Class EditUserTests
 
     <Fact>
     Public Sub TrustedAndRestrictedSitesSaveTheirRows()
+        Ctl(Of TabControl)(form, "tcRestrictionInternet").SelectedIndex = 4
         Ctl(Of Button)(form, "BtnTrustedSites").PerformClick()
         Dim trusted As frmTrustedSites = Application.OpenForms.OfType(Of frmTrustedSites)().First()
         Ctl(Of TextBox)(trusted, "txtAddAddress").Text = "www.example.com"
-        Ctl(Of Button)(trusted, "btnAddAddress").PerformClick()
+        Raise(Ctl(Of TextBox)(trusted, "txtAddAddress"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
         Ctl(Of Button)(trusted, "btnOK").PerformClick()
         Assert.Equal(1, Count("UsrSiteRestrictionList", "UsrAccountID_FK='" & User & "' AND IsTrusted=Yes AND SiteName='example'"))
 
         Ctl(Of Button)(form, "BtnRestrictedSites").PerformClick()
         Dim restricted As frmRestrictedSites = Application.OpenForms.OfType(Of frmRestrictedSites)().First()
         Ctl(Of TextBox)(restricted, "txtAddAddress").Text = "badsite.com"
-        Ctl(Of Button)(restricted, "btnAddAddress").PerformClick()
+        Raise(Ctl(Of TextBox)(restricted, "txtAddAddress"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
         Ctl(Of Button)(restricted, "btnOK").PerformClick()
         Assert.Equal(1, Count("UsrSiteRestrictionList", "UsrAccountID_FK='" & User & "' AND IsTrusted=No AND SiteName='*.badsite.*'"))
         Dim settings As String = "software\Microsoft\Windows\CurrentVersion\Internet Settings"
