@@ -74,7 +74,7 @@ Public Class frmUser
         Try
             For Each drUser As DataRow In dtUsers.Rows
                 Dim strUser As String = drUser("UserName").ToString
-                If drUser("Type").ToString = "Users" AndAlso Not objCommon.CheckUser(strUser, "Administrators") Then
+                If drUser("Type").ToString = "Users" AndAlso dtUsers.Select("Type='Administrators' AND UserName='" & strUser.Replace("'", "''") & "'").Length = 0 Then
                     objCommon.Setconnection()
                     Dim cmdDelete As OleDbCommand = objCommon.createCommand("DELETE FROM UsrAccountMaster WHERE UsrLogInName = ?")
                     cmdDelete.Parameters.AddWithValue("@UsrLogInName", strUser)
