@@ -190,4 +190,23 @@ Public Class PelteTroStartTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HomeStaysUsableAfterEditIsCancelled()
+        TestDb.Fresh()
+        SetAdministrator(True)
+        Using home As New frmUser, boxes As New MessageBoxes, tm As New Timer With {.Interval = 50}
+            home.Show()
+            AddHandler tm.Tick, Sub()
+                                    Dim edit As frmEditUser = OpenForm(Of frmEditUser)()
+                                    If edit Is Nothing Then Return
+                                    tm.Stop()
+                                    Click(edit.pbxCancel)
+                                End Sub
+            tm.Start()
+            Click(home.pbxEditUser)
+            Assert.False(tm.Enabled, "frmEditUser did not open")
+            Assert.True(home.Enabled)
+        End Using
+    End Sub
+
 End Class

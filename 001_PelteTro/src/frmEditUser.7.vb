@@ -510,7 +510,7 @@ Partial Public Class frmEditUser
         End Try
     End Sub
     ''' <summary>
-    ''' bCancelClick is set before Dispose so anything checking it after the form closes sees the
+    ''' bCancelClick is set before Close so anything checking it after the form closes sees the
     ''' cancel. CancelAsync only requests that the worker stop; it does not wait for it.
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -518,7 +518,7 @@ Partial Public Class frmEditUser
         bCancelClick = True
         BackgroundWorker1.CancelAsync()
         GC.Collect()
-        Dispose()
+        Close()
     End Sub
     Private Sub pbxCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxCancel.Click
         btnCancel_Click(sender, e)

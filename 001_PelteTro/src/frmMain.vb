@@ -191,9 +191,14 @@ Public Class frmMain
 
     ''' <summary>
     ''' The skin is docked over the whole form, above the MDI client; it goes under it so the windows
-    ''' opened inside (Home, Reports, Options, Support) show, with the menu buttons still on top.
+    ''' opened inside (Home, Reports, Options, Support) show, with the menu buttons and the skin's
+    ''' minimize and help buttons, lifted onto the form at their places, still on top.
     ''' </summary>
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For Each pbx As PictureBox In {Theme1.pbxMinimize, Theme1.pbxShowHelp}
+            Controls.Add(pbx)
+            pbx.BringToFront()
+        Next
         Theme1.SendToBack()
     End Sub
 

@@ -112,6 +112,7 @@ Public Class frmUser
     Private Sub pbxAddUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxAddUser.Click
         Dim frmCreate As New frmUserCreate
         frmCreate.ShowDialog()
+        frmCreate.Dispose()
         PopulateUsers()
     End Sub
 
