@@ -50,8 +50,8 @@ Public Class EvreRenTests
         Directory.Delete(Home, True)
     End Sub
 
-    ''' <summary>Today's schedule (tomorrow: the whole day); computer hours, internet half hours.</summary>
-    Private Sub Schedule(ByVal ComputerHours As Integer, ByVal ComputerFrom As Integer, ByVal ComputerTo As Integer, ByVal InternetFrom As Integer, ByVal InternetTo As Integer)
+    ''' <summary>Today's schedule (tomorrow: the whole day); computer hours, internet half hours (slots split by commas).</summary>
+    Private Sub Schedule(ByVal ComputerHours As Integer, ByVal ComputerFrom As Integer, ByVal ComputerTo As Integer, ByVal InternetFrom As String, ByVal InternetTo As String)
         Dim Row As String = "INSERT INTO UsrComp_InternetUsageSpecMaster(UsrAccountID_FK,ComputerHour,Computer_App_StyleID_FK,InternetHour,Internet_App_StyleID_FK,DayName,Computer_FromTime,Computer_EndTime,Internet_FromTime,Internet_EndTime) VALUES ('{0}',{1},1,24,1,'{2}','{3}','{4}','{5}','{6}')"
         TestDb.Exec(String.Format(Row, User, ComputerHours, Today.DayOfWeek, ComputerFrom, ComputerTo, InternetFrom, InternetTo))
         TestDb.Exec(String.Format(Row, User, 24, Today.AddDays(1).DayOfWeek, 0, 24, 0, 48))
@@ -169,6 +169,42 @@ Public Class EvreRenTests
         Assert.Equal(1, Count("UsrInternetLogInMaster"))
         Assert.Equal(1, Setting("NoBrowserOptions"))
         Assert.False(Browser.HasExited)
+    End Sub
+
+    <Fact>
+    Public Sub Timer_SetUpFirefoxProfile_LeavesFirefoxRunning()
+        Schedule(24, 0, 24, 0, 48)
+        Directory.CreateDirectory(Path.Combine(Home, "config", "Mozilla", "Firefox", "Profiles", "x.default", "Chrome"))
+        Browser = RunBrowser("firefox")
+        Start()
+        Tick(60)
+        Assert.False(Browser.WaitForExit(1000))
+    End Sub
+
+    <Fact>
+    Public Sub Timer_InsideSecondInternetSlot_KeepsProxyAndBrowser()
+        Dim HalfHour As Integer = Now.Hour * 2 + Now.Minute \ 30
+        Schedule(24, 0, 24, "0," & HalfHour, HalfHour & ",48")
+        Browser = RunBrowser("chrome")
+        Start()
+        Tick(60)
+        Assert.Equal(1, Setting("NoBrowserOptions"))
+        Assert.False(Browser.WaitForExit(1000))
+    End Sub
+
+    <Fact>
+    Public Sub Timer_ProgramOfAnotherAccount_IsNotRecorded()
+        Schedule(24, 0, 24, 0, 48)
+        Run("useradd", "er17other")
+        Start()
+        Browser = RunBrowser("er17mine")
+        File.Copy("/bin/sleep", Path.Combine(Home, "er17theirs"))
+        Dim Theirs As Process = Process.Start(New ProcessStartInfo("setpriv", "--reuid=er17other --regid=er17other --clear-groups " & Path.Combine(Home, "er17theirs") & " 60") With {.UseShellExecute = False})
+        Tick(120)
+        Theirs.Kill() : Theirs.WaitForExit()
+        Run("userdel", "er17other")
+        Assert.Equal(1, CInt(TestDb.Scalar("SELECT Count(*) FROM UsrProgramTransactionDetail WHERE ProgramName='er17mine'")))
+        Assert.Equal(0, CInt(TestDb.Scalar("SELECT Count(*) FROM UsrProgramTransactionDetail WHERE ProgramName LIKE '%er17theirs'")))
     End Sub
 
     <Fact>

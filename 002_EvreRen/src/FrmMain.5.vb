@@ -149,9 +149,9 @@ Partial Public Class FrmMain
                             End If
                             DisableInternetUser()
                             Exit For
-                        Else
+                        ElseIf count = UBound(arrFromTime) Then
+                            ' The last slot is passed too: no slot of the day holds the present time.
                             RegistryEntryForInternetBlock(False)
-                            Exit For
                         End If
                     Next
                     timeUsrLogoutUpdate = 0
@@ -338,6 +338,7 @@ Partial Public Class FrmMain
                     Dim profileDirs As DirectoryInfo() = di.GetDirectories("*.default")
                     For Each drSubdir As DirectoryInfo In profileDirs
                         FolderNameMozilla_Opera_Chrome = FirefoxProfile + "\\" + drSubdir.Name + "\\Chrome"
+                        strChromeDormeliaPath = FirefoxProfile + "\" + drSubdir.Name
                     Next
 
                     ' Firefox running with no *.default profile means a fresh install whose
@@ -482,6 +483,9 @@ Partial Public Class FrmMain
                         ' so they can point at it.
                         CreateBatchForProxyMozila(Action)
                         SetAttributes(BrowserPACScriptPath)
+                        ' A profile with its Chrome folder is set up: its menus are hidden and
+                        ' Firefox is left running.
+                        If Not bWebFilterAllow Then HideFirefoxSettings(strChromeDormeliaPath)
                     End If
                 End If
                 '' IE

@@ -73,6 +73,11 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
+    ''' The Terminal Services session of a process; False when the process cannot be read.
+    ''' </summary>
+    Private Declare Function ProcessIdToSessionId Lib "kernel32" (ByVal dwProcessId As Integer, ByRef pSessionId As Integer) As Boolean
+
+    ''' <summary>
     ''' Records the programs of this session started since the agent started in UsrProgramTransactionDetail:
     ''' one row per program, from its first start; each pass moves its end to the present time while it runs.
     ''' </summary>
@@ -83,9 +88,11 @@ Partial Public Class FrmMain
         SessionStart = SessionStart.Date.AddSeconds(Int(SessionStart.TimeOfDay.TotalSeconds))
         Dim dtRecorded As DataTable = RunSQL("Select ProgramName from UsrProgramTransactionDetail where UsrAccountID_FK=? and StartDateTime>=?", username, SessionStart)
         Dim Programs As New Dictionary(Of String, DateTime)
+        Dim AgentSessionId, SessionId As Integer
+        ProcessIdToSessionId(Agent.Id, AgentSessionId)
         For Each p As Process In Process.GetProcesses()
             Try
-                If p.SessionId = Agent.SessionId AndAlso p.StartTime >= SessionStart AndAlso (Not Programs.ContainsKey(p.ProcessName) OrElse p.StartTime < Programs(p.ProcessName)) Then
+                If ProcessIdToSessionId(p.Id, SessionId) AndAlso SessionId = AgentSessionId AndAlso p.StartTime >= SessionStart AndAlso (Not Programs.ContainsKey(p.ProcessName) OrElse p.StartTime < Programs(p.ProcessName)) Then
                     Programs(p.ProcessName) = p.StartTime
                 End If
             Catch ex As Exception
