@@ -49,6 +49,30 @@ Public Class EvleVelTests
         Assert.Equal("", messages)
     End Sub
 
+    ' The primary does not answer (as above) and its database is missing; 127.0.0.2, on this machine,
+    ' answers: Next connects to that server and its own database, and names it.
+    <Fact>
+    Public Sub NextConnectsToTheServerThePingsChose()
+        TestDb.Fresh()
+        TestDb.Exec("UPDATE MstServerList SET ServerURL = '255.255.255.255', SQLDataSource = 'primary.invalid', SQLDatabaseName = 'Missing'")
+        TestDb.Exec("INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQLDatabaseName, IsPrimary) VALUES ('127.0.0.2', '127.0.0.2', 'sa', 'pw', 'PCS', False)")
+        Dim messages As String = ""
+
+        Assert.Equal("Update server reached: 127.0.0.2.", ClickNext(messages))
+        Assert.Equal("", messages)
+    End Sub
+
+    ' No server answers (the primary, whose database is this machine's, is left unopened): Next says so.
+    <Fact>
+    Public Sub NoAnsweringServerIsNotReached()
+        TestDb.Fresh()
+        TestDb.Exec("UPDATE MstServerList SET ServerURL = '255.255.255.255'")
+        Dim messages As String = ""
+
+        Assert.Equal("The update server could not be reached.", ClickNext(messages))
+        Assert.Equal("", messages)
+    End Sub
+
     ' The update server's database cannot be opened: Next tells the user that updates cannot be
     ' checked now, and the window stays usable.
     <Fact>

@@ -718,6 +718,7 @@ Partial Public Class Common
             VarPing = New Ping()
             dsServer = New DataSet()
 
+            IPADD = ""
             strOldServerList = ""
             i = 0
 

@@ -25,8 +25,8 @@ Public Class frmLiveUpdate
         lblStatus.Text = "Looking for an update server..."
         lblStatus.Refresh()
         objCommon.GetconnectionString()
-        objCommon.SetconnectionSQL()
-        If objCommon.connSQL IsNot Nothing AndAlso objCommon.connSQL.State = ConnectionState.Open Then
+        If Common.IPADD <> "" Then objCommon.SetconnectionSQL()
+        If Common.IPADD <> "" AndAlso objCommon.connSQL IsNot Nothing AndAlso objCommon.connSQL.State = ConnectionState.Open Then
             picServer.Image = My.Resources.servertopc2
             lblStatus.Text = "Update server reached: " & Common.IPADD & "."
         Else
