@@ -33,7 +33,7 @@ Public Class EvleVelTests
             EvleVel.Common.strOldServer(i) = "10.0.0." & i
         Next
         TestDb.Exec("UPDATE MstServerList SET ServerURL = '255.255.255.255', SQLDataSource = 'Silent'")
-        TestDb.Exec("INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQLDatabaseName, IsPrimary) VALUES ('127.0.0.1', 'Local', 'sa', 'pw', 'PCS', False)")
+        TestDb.Exec("INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQLDatabaseName, IsPrimary) VALUES ('127.0.0.1', 'localhost', 'sa', 'pw', 'PCS', False)")
         Dim log As String = IO.Path.Combine(Application.StartupPath, "Pinging.txt")
         IO.File.Delete(log)
         Dim messages As String = ""
@@ -45,7 +45,7 @@ Public Class EvleVelTests
         Assert.Contains("reached: 127.0.0.1", status)
         Dim lines As String() = IO.File.ReadAllLines(log)
         Assert.Equal("IP ADDRESS 1 : Silent  --  0", lines(0))
-        Assert.Equal("IP ADDRESS 2 : Local  --  1", lines(1))
+        Assert.Equal("IP ADDRESS 2 : localhost  --  1", lines(1))
         Assert.Equal("", messages)
     End Sub
 
