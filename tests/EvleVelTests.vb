@@ -33,7 +33,7 @@ Public Class EvleVelTests
             EvleVel.Common.strOldServer(i) = "10.0.0." & i
         Next
         TestDb.Exec("UPDATE MstServerList SET ServerURL = '255.255.255.255', SQLDataSource = 'Silent'")
-        TestDb.Exec("INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQLDatabaseName, IsPrimary) VALUES ('127.0.0.1', 'Local', 'sa', 'pw', 'PCS', False)")
+        TestDb.Exec("INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQLDatabaseName, IsPrimary) VALUES ('127.0.0.1', 'localhost', 'sa', 'pw', 'PCS', False)")
         Dim log As String = IO.Path.Combine(Application.StartupPath, "Pinging.txt")
         IO.File.Delete(log)
         Dim messages As String = ""
@@ -45,7 +45,31 @@ Public Class EvleVelTests
         Assert.Contains("reached: 127.0.0.1", status)
         Dim lines As String() = IO.File.ReadAllLines(log)
         Assert.Equal("IP ADDRESS 1 : Silent  --  0", lines(0))
-        Assert.Equal("IP ADDRESS 2 : Local  --  1", lines(1))
+        Assert.Equal("IP ADDRESS 2 : localhost  --  1", lines(1))
+        Assert.Equal("", messages)
+    End Sub
+
+    ' The primary does not answer (as above) and its database is missing; 127.0.0.2, on this machine,
+    ' answers: Next connects to that server and its own database, and names it.
+    <Fact>
+    Public Sub NextConnectsToTheServerThePingsChose()
+        TestDb.Fresh()
+        TestDb.Exec("UPDATE MstServerList SET ServerURL = '255.255.255.255', SQLDataSource = 'primary.invalid', SQLDatabaseName = 'Missing'")
+        TestDb.Exec("INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQLDatabaseName, IsPrimary) VALUES ('127.0.0.2', '127.0.0.2', 'sa', 'pw', 'PCS', False)")
+        Dim messages As String = ""
+
+        Assert.Equal("Update server reached: 127.0.0.2.", ClickNext(messages))
+        Assert.Equal("", messages)
+    End Sub
+
+    ' No server answers (the primary, whose database is this machine's, is left unopened): Next says so.
+    <Fact>
+    Public Sub NoAnsweringServerIsNotReached()
+        TestDb.Fresh()
+        TestDb.Exec("UPDATE MstServerList SET ServerURL = '255.255.255.255'")
+        Dim messages As String = ""
+
+        Assert.Equal("The update server could not be reached.", ClickNext(messages))
         Assert.Equal("", messages)
     End Sub
 
