@@ -1,0 +1,1 @@
+%windir%\system32\MsiExec.exe /I{A78B609F-D300-48EB-B2FC-D3DA6FB6CFC3}
