@@ -904,9 +904,12 @@ Imports System.Security.Cryptography.X509Certificates
 
         ' ProcessName excludes ".exe", so the lowercase names are compared bare.
         For Each myProcess In processes
-            If myProcess.ProcessName.ToLower.Equals(strProcessName1) OrElse myProcess.ProcessName.ToLower.Equals(strProcessName2) OrElse myProcess.ProcessName.ToLower.Equals(strProcessName3) Then
-                Return True
-            End If
+            Try
+                If myProcess.ProcessName.ToLower.Equals(strProcessName1) OrElse myProcess.ProcessName.ToLower.Equals(strProcessName2) OrElse myProcess.ProcessName.ToLower.Equals(strProcessName3) Then
+                    Return True
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
 
         Return False
@@ -932,13 +935,16 @@ Imports System.Security.Cryptography.X509Certificates
 
         For Each proc As Process In processeslist
 
-            ' Any process matching these names is killed. An exception from Kill is not caught
-            ' here and ends BeforeUninstall.
-            If proc.ProcessName.ToLower.Equals(strProcessName1) Or proc.ProcessName.ToLower.Equals(strProcessName2) Or proc.ProcessName.ToLower.Equals(strProcessName3) Then
-                isExist = True
-                proc.Kill()
-            Else
-            End If
+            ' Any process matching these names is killed; one that exits meanwhile is passed over.
+            ' Any other exception from Kill is not caught here and ends BeforeUninstall.
+            Try
+                If proc.ProcessName.ToLower.Equals(strProcessName1) Or proc.ProcessName.ToLower.Equals(strProcessName2) Or proc.ProcessName.ToLower.Equals(strProcessName3) Then
+                    isExist = True
+                    proc.Kill()
+                Else
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
     End Sub
 

@@ -314,7 +314,7 @@ Public Class frmUninstall
 
     ''' <summary>
     ''' For each account row, the current Windows user is cleaned through its live profile. Any
-    ''' other user has its hive mounted only when at least one of the three lookups found rows.
+    ''' other user has its hive mounted only when at least one of the four lookups found rows.
     ''' </summary>
     Public Sub GetUsers()
         Dim strSqlQuery As String = "SELECT * FROM UsrAccountMaster"
@@ -324,11 +324,12 @@ Public Class frmUninstall
                 Dim strUsername As String = dtDBUsers.Rows(iCount).Item("UsrLogInName").ToString().Trim()
                 lblStatus.Text = "Removing restriction of user " & strUsername & " (If Any)..."
                 If (strUsername.ToString().Trim() <> System.Environment.UserName.ToString().Trim()) Then
-                    bProgramAccess = False : bComputerInternetAccess = False : bAdvanced = False
+                    bProgramAccess = False : bComputerInternetAccess = False : bLockoutUser = False : bAdvanced = False
                     GetProgramAccess(strUsername)
                     GetComputerInternetAccess(strUsername)
+                    GetLockoutUser(strUsername)
                     GetAdvancedRestriction(strUsername)
-                    If bProgramAccess = True OrElse bComputerInternetAccess = True OrElse bAdvanced = True Then
+                    If bProgramAccess = True OrElse bComputerInternetAccess = True OrElse bLockoutUser = True OrElse bAdvanced = True Then
                         Load_hv()
                         strKeyName = strUsername.ToString()
                         ' For example, user kid gives %SystemDrive%\Documents and
@@ -488,6 +489,7 @@ Public Class frmUninstall
                     key = .OpenSubKey(path, True)
                     DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "DisableTaskMgr")
 
+                    path = strKeyName.ToString() & "\Software\Policies\Microsoft\Windows\System"
                     key = .OpenSubKey(path, True)
                     DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "DisableCMD")
 
@@ -495,8 +497,8 @@ Public Class frmUninstall
 
                 If bLockoutUser = True Then
                     path = strKeyName.ToString() & "\software\Microsoft\Windows NT\CurrentVersion\Winlogon"
-                    key = .OpenSubKey(path & "\Shell", True)
-                    DeleteRegistryValue(path, Registry.Users, key, bProgramAccess, "Shell")
+                    key = .OpenSubKey(path, True)
+                    DeleteRegistryValue(path, Registry.Users, key, bLockoutUser, "Shell")
                     DeleteRegistryEntry(path, Registry.Users, key, bProgramAccess, "Shell")
                 End If
                 .Close()
@@ -628,16 +630,19 @@ Public Class frmUninstall
         Dim processList() As Process = Process.GetProcesses()
         Dim strDORMELIAClient = "evreren", strCSSSPVName = "peltetro", strAldetro = "aldetro"
         For Each p As Process In processList
-            If p.ProcessName.ToLower().Equals(strDORMELIAClient) OrElse p.ProcessName.ToLower().Equals(strCSSSPVName) OrElse p.ProcessName.ToLower().Equals(strAldetro) Then
-                Return True
-            End If
+            Try
+                If p.ProcessName.ToLower().Equals(strDORMELIAClient) OrElse p.ProcessName.ToLower().Equals(strCSSSPVName) OrElse p.ProcessName.ToLower().Equals(strAldetro) Then
+                    Return True
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
         Return False
 
     End Function
     ''' <summary>
-    ''' Kill returns before the process has exited, and it throws if access is denied or the process
-    ''' has already gone. Such an exception propagates into the Load handler.
+    ''' Kill returns before the process has exited, and it throws if access is denied. Such an
+    ''' exception propagates into the Load handler; a process that has already gone is passed over.
     ''' </summary>
     Public Sub TerminateProcess()
 
@@ -653,10 +658,13 @@ Public Class frmUninstall
 
         For Each p As Process In objmc
 
-            If p.ProcessName.ToLower().Equals(strDORMELIAClient) Or p.ProcessName.ToLower().Equals(strCSSSPVName) Or p.ProcessName.ToLower().Equals(strDORMELIAWebFilter) Then
-                isRunning = True
-                p.Kill()
-            End If
+            Try
+                If p.ProcessName.ToLower().Equals(strDORMELIAClient) Or p.ProcessName.ToLower().Equals(strCSSSPVName) Or p.ProcessName.ToLower().Equals(strDORMELIAWebFilter) Then
+                    isRunning = True
+                    p.Kill()
+                End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
     End Sub
 
