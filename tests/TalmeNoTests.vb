@@ -40,6 +40,31 @@ Public Class TalmeNoTests
             Assert.True(kit.Untouched("tnfree"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub UninstallEndsPelteTroStartedAsTheReadmeSays()
+        Dim bin As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../bin/"))
+        Using kit As New CleanUpKit(), p As Process = Process.Start(New ProcessStartInfo(bin & "PelteTro", bin & "PelteTro.exe") With {.UseShellExecute = False})
+            Assert.False(p.WaitForExit(1000))
+            Using f As New frmUninstall()
+                f.Show()
+            End Using
+            Assert.True(p.WaitForExit(5000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UninstallRemovesLockOutShellAndDisableCMD()
+        Using kit As New CleanUpKit("tn19kid")
+            kit.Restrict("tn19kid")
+            kit.LockOut("tn19kid")
+            Using f As New frmUninstall()
+                f.Show()
+            End Using
+            Assert.Null(CleanUpKit.Value("tn19kid", CleanUpKit.Winlogon, "Shell"))
+            Assert.Null(CleanUpKit.Value("tn19kid", CleanUpKit.CmdPolicy, "DisableCMD"))
+        End Using
+    End Sub
 End Class
 
 ''' <summary>
@@ -52,6 +77,8 @@ Friend NotInheritable Class CleanUpKit
 
     Private Const Explorer As String = "\software\Microsoft\Windows\CurrentVersion\Policies\explorer"
     Private Const Proxy As String = "\software\Microsoft\Windows\CurrentVersion\Internet Settings"
+    Public Const Winlogon As String = "\software\Microsoft\Windows NT\CurrentVersion\Winlogon"
+    Public Const CmdPolicy As String = "\Software\Policies\Microsoft\Windows\System"
     Private ReadOnly db As EvleVel.Common = TestDb.Fresh()
     Private ReadOnly accounts As String()
     Private ReadOnly path As String = Environment.GetEnvironmentVariable("PATH")
@@ -78,6 +105,13 @@ Friend NotInheritable Class CleanUpKit
         Insert("UsrProgramAccessMaster", "UsrAccountID_FK,ProgramName", user, "game.exe")
         Insert("UsrComp_InternetUsageSpecMaster", "UsrAccountID_FK,DayName", user, "Monday")
         Insert("UsrWindowsConfigRestriction", "UsrAccountID_FK,WindowsPolicyID_FK,IsRestricted", user, 1, 1)
+    End Sub
+
+    ''' <summary>Locks the account out as PelteTro does: a UsrLockOut row, Winlogon's Shell and DisableCMD.</summary>
+    Public Sub LockOut(ByVal user As String)
+        Insert("UsrLockOut", "UsrAccountID_FK", user)
+        Registry.Users.CreateSubKey(user & Winlogon).SetValue("Shell", "wscript.exe ""LockoutUser.vbs""")
+        Registry.Users.CreateSubKey(user & CmdPolicy).SetValue("DisableCMD", 1)
     End Sub
 
     Public Sub SetAdminPassword(ByVal password As String)
@@ -107,7 +141,7 @@ Friend NotInheritable Class CleanUpKit
             CInt(Value(user, Explorer, "NoRun")) = 1 AndAlso Value(user, Proxy, "ProxyServer") IsNot Nothing
     End Function
 
-    Private Shared Function Value(ByVal user As String, ByVal key As String, ByVal name As String) As Object
+    Public Shared Function Value(ByVal user As String, ByVal key As String, ByVal name As String) As Object
         Using k As RegistryKey = Registry.Users.OpenSubKey(user & key)
             Return If(k Is Nothing, Nothing, k.GetValue(name))
         End Using
