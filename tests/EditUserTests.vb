@@ -12,6 +12,8 @@ Public Class EditUserTests
     Private Const User As String = "edituser_kid"
     Private Const Explorer As String = "software\Microsoft\Windows\CurrentVersion\Policies\explorer"
     Private Const Winlogon As String = "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Winlogon"
+    Private Const PolicySystem As String = "software\Microsoft\Windows\CurrentVersion\Policies\system"
+    Private Const Cmd As String = "Software\Policies\Microsoft\Windows\System"
     Private Const Settings As String = "software\Microsoft\Windows\CurrentVersion\Internet Settings"
     Private ReadOnly dismisser As New Timer With {.Interval = 100}
     Private form As frmEditUser
@@ -27,9 +29,9 @@ Public Class EditUserTests
         IO.Directory.CreateDirectory(IO.Path.Combine(menu, "Start Menu", "Programs", "Games"))
         Environment.SetEnvironmentVariable("ALLUSERSPROFILE", menu)
         ' the values the tests read start absent (keys stay: Mono keeps open key handlers of this process)
-        For Each kv As String In {Explorer & "|NoControlPanel", Winlogon & "|Shell", Settings & "|ProxyEnable", Settings & "|ProxyOverride"}
-            Using k As RegistryKey = Registry.Users.OpenSubKey(User & "\" & kv.Split("|"c)(0), True)
-                If k IsNot Nothing Then k.DeleteValue(kv.Split("|"c)(1), False)
+        For Each key As String In {Explorer, Explorer & "\DisallowRun", PolicySystem, Cmd, Winlogon, Settings}
+            Using k As RegistryKey = Registry.Users.OpenSubKey(User & "\" & key, True)
+                If k IsNot Nothing Then Array.ForEach(k.GetValueNames(), Sub(v) k.DeleteValue(v))
             End Using
         Next
         Common.gUserName = User : Common.gDisplayName = User : Common.gProfileID = "2" : Common.gUserType = "Users"
@@ -160,12 +162,58 @@ Public Class EditUserTests
     End Sub
 
     <Fact>
-    Public Sub SuspendSavesTheRowAndLiftsThePolicies()
+    Public Sub ProfileChangeWritesItsRestrictedPolicies()
+        ' Adolescent (row 2) restricts policies 1, 3, 4, 7, 8, 9 and 10, not 2, 5 or 6 (MstDefaultAdvancedRestriction)
+        Raise(Ctl(Of DataGridView)(form, "dgvRestrictionLevel"), "OnCellClick", New DataGridViewCellEventArgs(1, 2))
+        Raise(Ctl(Of PictureBox)(form, "pbxOK"), "OnClick", EventArgs.Empty)
+
+        Assert.All({"NoControlPanel", "NoRun", "NoAddRemove", "NoWindowsUpdate"}, Sub(v) Assert.Equal(1, HkuValue(Explorer, v)))
+        Assert.Equal(1, HkuValue(PolicySystem, "DisableTaskMgr"))
+        Assert.Equal(1, HkuValue(Cmd, "DisableCMD"))
+        Assert.All({"NoDrives", "NoSetTaskbar"}, Sub(v) Assert.Null(HkuValue(Explorer, v)))
+        Assert.Null(HkuValue(PolicySystem, "NoDispCPL"))
+    End Sub
+
+    ''' <summary>Hour combos and green cells of both schedule grids.</summary>
+    Private Function ShownHours() As String
+        Dim s As String = Ctl(Of ComboBox)(form, "cmbComputerHours").Text & "/" & Ctl(Of ComboBox)(form, "cmbInternetHours").Text
+        For Each name As String In {"c1flexClassicRestrictionComputer", "c1flexClassicRestrictionInternetUsage"}
+            Dim g As C1FlexGridClassic = Ctl(Of C1FlexGridClassic)(form, name)
+            For r As Integer = 1 To g.Rows - 1
+                s &= "/" & String.Concat(Enumerable.Range(1, g.Cols - 1).Select(Function(c) If(CType(g.Cell(CellPropertySettings.flexcpBackColor, r, c), Color) = Color.LawnGreen, "1", "0")))
+            Next
+        Next
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub NewAccountShowsTheHoursItsProfileWrites()
+        ' the account has no schedule rows yet: the grids show the profile's seed rows
+        Raise(Ctl(Of DataGridView)(form, "dgvRestrictionLevel"), "OnCellClick", New DataGridViewCellEventArgs(1, 2))
+        Dim shown As String = ShownHours()
+        Raise(Ctl(Of PictureBox)(form, "pbxOK"), "OnClick", EventArgs.Empty)
+        ' Edit again: the grids show the rows the profile change wrote
+        form = New frmEditUser()
+        form.Show()
+        Assert.Equal(shown, ShownHours())
+    End Sub
+
+    <Fact>
+    Public Sub SuspendLiftsThePoliciesAndReinitiateGivesThemBack()
         TestDb.Exec("INSERT INTO UsrWindowsConfigRestriction(UsrAccountID_FK,WindowsPolicyID_FK,IsRestricted) VALUES('" & User & "',1,True)")
+        TestDb.Exec("INSERT INTO UsrProgramBlocked(UsrAccountID_FK,ProgramName) VALUES('" & User & "','game.exe')")
         SubmitDialog(Of frmSuspendRestrictions)("btnSuspendRestrictions", "cmbRestrictedDays", 2)
 
         Assert.Equal("2", TestDb.Scalar("SELECT RestrictionDays FROM UsrSuspendedRestriction WHERE UsrAccountID_FK='" & User & "'").ToString())
         Assert.Equal(0, HkuValue(Explorer, "NoControlPanel"))
+        Assert.Null(HkuValue(Explorer & "\DisallowRun", "0"))
+        ' Edit again: the button now reads "Reinitiate Restrictions.."
+        form = New frmEditUser()
+        form.Show()
+        Ctl(Of Button)(form, "btnSuspendRestrictions").PerformClick()
+        Assert.Equal("game.exe", HkuValue(Explorer & "\DisallowRun", "0"))
+        Assert.Equal(1, Count("UsrProgramBlocked", "UsrAccountID_FK='" & User & "' AND ProgramName='game.exe'"))
+        Assert.Equal(1, HkuValue(Explorer, "NoControlPanel"))
     End Sub
 
     <Fact>

@@ -12,19 +12,11 @@ Partial Public Class frmEditUser
         Dim key As Microsoft.Win32.RegistryKey
         key = Microsoft.Win32.Registry.Users
 
-        ' Both handles open the same DisallowRun subkey. rkey only tests whether it exists and is
-        ' then replaced by the parent policy key; skey receives the program list.
-        Dim rkey As Microsoft.Win32.RegistryKey = key.OpenSubKey(path & "\" & "DisallowRun", True)
+        ' One handle per key: skey is the DisallowRun subkey (Nothing when absent) and receives the
+        ' program list; rkey is the parent policy key. CreateSubKey opens the key if it already
+        ' exists, so this works whether or not the parent policy key is present.
         Dim skey As Microsoft.Win32.RegistryKey = key.OpenSubKey(path & "\" & "DisallowRun", True)
-
-        If rkey Is Nothing Then
-            ' CreateSubKey opens the key if it already exists, so this works whether or not the
-            ' parent policy key is present.
-            rkey = key.CreateSubKey(path)
-        Else
-            rkey.Close()
-            rkey = key.OpenSubKey(path, True)
-        End If
+        Dim rkey As Microsoft.Win32.RegistryKey = key.CreateSubKey(path)
 
         If disable Then
             ' The flag named by names is set to 1 on the parent key, beside the DisallowRun list
@@ -87,17 +79,9 @@ Partial Public Class frmEditUser
             key = Microsoft.Win32.Registry.Users
 
             ' path is used as given, so the caller must prefix it with the hive name under
-            ' HKEY_USERS.
-            Dim rkey As Microsoft.Win32.RegistryKey = key.OpenSubKey(path & "\" & "DisallowRun", True)
-
+            ' HKEY_USERS. One handle per key, as in the overload above.
             Dim skey As Microsoft.Win32.RegistryKey = key.OpenSubKey(path & "\" & "DisallowRun", True)
-
-            If rkey Is Nothing Then
-                rkey = key.CreateSubKey(path)
-            Else
-                rkey.Close()
-                rkey = key.OpenSubKey(path, True)
-            End If
+            Dim rkey As Microsoft.Win32.RegistryKey = key.CreateSubKey(path)
 
             If disable Then
                 rkey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
@@ -248,18 +232,19 @@ Partial Public Class frmEditUser
 
             If ds.Tables.Count > 0 Then
 
-                ' Rows map to policies by position after ORDER BY WindowsPolicyID_FK, not by ID
-                ' value. Missing rows leave later policies untouched. Rows 9 and 10 change
+                ' Each row picks its policy by WindowsPolicyID_FK (1 NoControlPanel ... 9
+                ' DisableCMD). A policy without a row is left untouched. Policies 10 and 11 change
                 ' nothing.
                 For intCRow As Integer = 0 To ds.Tables(0).Rows.Count - 1
+                    Dim intPolicyID As Integer = CInt(ds.Tables(0).Rows(intCRow).Item("WindowsPolicyID_FK"))
 
-                    If intCRow = 0 Then
+                    If intPolicyID = 1 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("NoControlPanel", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         Else
                             RegEnable("NoControlPanel", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         End If
-                    ElseIf intCRow = 1 Then
+                    ElseIf intPolicyID = 2 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             ' 67108863 is 0x3FFFFFF: 26 bits, one per drive letter A to Z, so
                             ' every drive is hidden. 0 hides none. Both branches pass True, so the
@@ -268,50 +253,50 @@ Partial Public Class frmEditUser
                         Else
                             Disable_explorer("\software\Microsoft\Windows\CurrentVersion\Policies\explorer", True, Environment.ExpandEnvironmentVariables("%SystemDrive%") + "\Documents and Settings\" + strKeyName + "\NTUSER.DAT", Common.gUserName, 0, "NoDrives")
                         End If
-                    ElseIf intCRow = 2 Then
+                    ElseIf intPolicyID = 3 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("NoRun", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         Else
                             RegEnable("NoRun", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         End If
-                    ElseIf intCRow = 3 Then
+                    ElseIf intPolicyID = 4 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("NoAddRemove", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         Else
                             RegEnable("NoAddRemove", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         End If
-                    ElseIf intCRow = 4 Then
+                    ElseIf intPolicyID = 5 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("NoSetTaskbar", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         Else
                             RegEnable("NoSetTaskbar", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         End If
-                    ElseIf intCRow = 5 Then
+                    ElseIf intPolicyID = 6 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("NoDispCPL", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                         Else
                             RegEnable("NoDispCPL", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                         End If
-                    ElseIf intCRow = 6 Then
+                    ElseIf intPolicyID = 7 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("NoWindowsUpdate", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         Else
                             RegEnable("NoWindowsUpdate", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                         End If
-                    ElseIf intCRow = 7 Then
+                    ElseIf intPolicyID = 8 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("DisableTaskMgr", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                         Else
                             RegEnable("DisableTaskMgr", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                         End If
-                    ElseIf intCRow = 8 Then
+                    ElseIf intPolicyID = 9 Then
                         If (Convert.ToBoolean(ds.Tables(0).Rows(intCRow).Item("IsRestricted")) = True) Then
                             RegDisable("DisableCMD", "\Software\Policies\Microsoft\Windows\System")
                         Else
                             RegEnable("DisableCMD", "\Software\Policies\Microsoft\Windows\System")
                         End If
-                    ElseIf intCRow = 9 Then
-                    ElseIf intCRow = 10 Then
+                    ElseIf intPolicyID = 10 Then
+                    ElseIf intPolicyID = 11 Then
                     End If
                 Next
             End If

@@ -74,23 +74,23 @@ INSERT INTO UsrWarningSettingsMaster VALUES (10, 5, 'Y');
 INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQLDatabaseName, IsPrimary)
   VALUES ('127.0.0.1', '127.0.0.1', '', '', 'PCS', -1);
 
--- Profiles: computer hours / internet hours a day and the allowed hours (FrmMain.2.vb)
-INSERT INTO MstPredefinedProfile VALUES (1, 'Child', 'Ages 5 to 8: 2 computer hours, 6 internet hours, 7:00 to 18:00', 2, 6, 1, 1);
-INSERT INTO MstPredefinedProfile VALUES (2, 'Young', 'Ages 9 to 12: 3 computer hours, 10 internet hours, 7:00 to 20:00', 3, 10, 1, 1);
-INSERT INTO MstPredefinedProfile VALUES (3, 'Adolescent', 'Ages 13 to 15: 4 computer hours, 14 internet hours, 7:00 to 22:00', 4, 14, 1, 1);
-INSERT INTO MstPredefinedProfile VALUES (4, 'Teen', 'Ages 16 to 18: 6 computer hours, no internet hours, 7:00 to 22:00', 6, 0, 1, 1);
+-- Profiles: computer hours / internet hours a day and the allowed hours, as a change to the profile
+-- writes them (ResetComputerUsage, 001_PelteTro/src/frmEditUser.7.vb)
+INSERT INTO MstPredefinedProfile VALUES (1, 'Child', 'Ages 5 to 8: 2 computer hours from 7:00 to 18:00, 2 internet hours', 2, 2, 1, 1);
+INSERT INTO MstPredefinedProfile VALUES (2, 'Young', 'Ages 9 to 12: 4 computer hours from 7:00 to 20:00, 4 internet hours', 4, 4, 1, 1);
+INSERT INTO MstPredefinedProfile VALUES (3, 'Adolescent', 'Ages 13 to 15: 6 computer hours from 7:00 to 22:00, 6 internet hours', 6, 6, 1, 1);
+INSERT INTO MstPredefinedProfile VALUES (4, 'Teen', 'Ages 16 to 18: 8 computer hours from 7:00 to 23:00, 8 internet hours', 8, 8, 1, 1);
 INSERT INTO MstPredefinedProfile VALUES (5, 'Adult', 'Administrator: no restrictions', 24, 24, 1, 1);
 INSERT INTO MstPredefinedProfile VALUES (6, 'Standard', 'Standard user: computer all day, 5 internet hours', 24, 5, 1, 1);
 INSERT INTO MstPredefinedProfile VALUES (7, 'Custom', 'Administrator: your own settings', 24, 24, 1, 1);
 -- Allowed hours per day: computer grid columns are hours (from-hour, to-hour), internet grid
--- columns half hours (first and last half hour); Monday to Sunday in MstDayDetailID order.
+-- columns half hours (first and last half hour: the whole day); Monday to Sunday in MstDayDetailID order.
 WITH d(n, day) AS (VALUES (1,'Monday'),(2,'Tuesday'),(3,'Wednesday'),(4,'Thursday'),(5,'Friday'),(6,'Saturday'),(7,'Sunday')),
-     p(id, f, t) AS (VALUES (1,7,18),(2,7,20),(3,7,22),(4,7,22),(5,0,24),(6,0,24),(7,0,24))
+     p(id, f, t) AS (VALUES (1,7,18),(2,7,20),(3,7,22),(4,7,23),(5,0,24),(6,0,24),(7,0,24))
 INSERT INTO MstPredefined_Comp_Internet_UsageDaySpecDetail
-  SELECT (p.id - 1) * 7 + d.n, p.id, d.day, p.f, CASE WHEN p.id = 4 AND d.n > 5 THEN 23 ELSE p.t END, p.f * 2 + 1,
-         (CASE WHEN p.id = 4 AND d.n > 5 THEN 23 ELSE p.t END) * 2 FROM p, d ORDER BY 1;
+  SELECT (p.id - 1) * 7 + d.n, p.id, d.day, p.f, p.t, 1, 48 FROM p, d ORDER BY 1;
 
--- The Windows policies, in the order the restriction code applies them by position
+-- The Windows policies, numbered as the restriction code applies them (1 NoControlPanel ... 9 DisableCMD)
 INSERT INTO MstWindowsConfigPolicy VALUES (1, 'Remove Control Panel'), (2, 'Hide drives in My Computer'), (3, 'Remove Run from the Start menu'),
   (4, 'Remove Add or Remove Programs'), (5, 'Prevent changes to the Taskbar and Start menu'), (6, 'Remove Display in Control Panel'),
   (7, 'Remove access to Windows Update'), (8, 'Remove Task Manager'), (9, 'Prevent access to the command prompt'),
