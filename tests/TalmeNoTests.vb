@@ -65,6 +65,47 @@ Public Class TalmeNoTests
             Assert.Null(CleanUpKit.Value("tn19kid", CleanUpKit.CmdPolicy, "DisableCMD"))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Finish ends the program (End), so TalmeNo runs as its own process, started the README's way on
+    ''' the tests' folder (its database and shipped Uninstall.bat), and is driven with xdotool as a user
+    ''' would: the password twice, then Enter for each question and for Finish (the form's Enter key).
+    ''' </summary>
+    <Fact>
+    Public Sub FinishRunsUninstallBat()
+        Const msiExec As String = "MsiExec.exe /I{A78B609F-D300-48EB-B2FC-D3DA6FB6CFC3}"
+        Dim bin As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../bin/"))
+        Dim log As String = IO.Path.GetTempFileName()
+        Using kit As New CleanUpKit()
+            kit.SetAdminPassword("s3cret")
+            Dim start As New ProcessStartInfo(bin & "TalmeNo", Application.StartupPath & "/TalmeNo.exe") With {.UseShellExecute = False}
+            start.EnvironmentVariables("LD_PRELOAD") = bin & "libwinexec.so"
+            start.EnvironmentVariables("WINDOWS_HOST_LOG") = log
+            Using p As Process = Process.Start(start)
+                XdoTool("search --sync --name ""^Harbor Guard Software$"" windowfocus --sync key --delay 50 s 3 c r e t Tab s 3 c r e t Return")
+                For i As Integer = 1 To 20
+                    If p.WaitForExit(1000) Then Exit For
+                    XdoTool("key Return")
+                Next
+                If Not p.HasExited Then p.Kill()
+            End Using
+        End Using
+        ' The batch file runs on after TalmeNo has ended.
+        Dim hostLog As String = ""
+        For i As Integer = 1 To 50
+            hostLog = IO.File.ReadAllText(log)
+            If hostLog.Contains(msiExec) Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        IO.File.Delete(log)
+        Assert.Contains(msiExec, hostLog)
+    End Sub
+
+    Private Shared Sub XdoTool(ByVal arguments As String)
+        Using x As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False})
+            If Not x.WaitForExit(20000) Then x.Kill()
+        End Using
+    End Sub
 End Class
 
 ''' <summary>
