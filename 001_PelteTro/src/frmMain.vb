@@ -219,6 +219,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         GC.Collect()
+        niPCS.Dispose()
         Application.Exit()
     End Sub
 
