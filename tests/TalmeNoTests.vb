@@ -41,9 +41,11 @@ Public Class TalmeNoTests
         End Using
     End Sub
 
+    ''' <summary>The build's output folder, where the programs and their links to mono are.</summary>
+    Private Shared ReadOnly bin As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../bin/"))
+
     <Fact>
     Public Sub UninstallEndsPelteTroStartedAsTheReadmeSays()
-        Dim bin As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../bin/"))
         Using kit As New CleanUpKit(), p As Process = Process.Start(New ProcessStartInfo(bin & "PelteTro", bin & "PelteTro.exe") With {.UseShellExecute = False})
             Assert.False(p.WaitForExit(1000))
             Using f As New frmUninstall()
@@ -74,7 +76,6 @@ Public Class TalmeNoTests
     <Fact>
     Public Sub FinishRunsUninstallBat()
         Const msiExec As String = "MsiExec.exe /I{A78B609F-D300-48EB-B2FC-D3DA6FB6CFC3}"
-        Dim bin As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../bin/"))
         Dim log As String = IO.Path.GetTempFileName()
         Using kit As New CleanUpKit()
             kit.SetAdminPassword("s3cret")

@@ -250,31 +250,27 @@ Partial Public Class Common
             Dim userId As String = ""
             Dim dataSource As String = ""
 
-            ' The server that the pings of GetconnectionString chose; before any ping, the first row
-            ' flagged IsPrimary. With neither, connSQL is left as it was, possibly Nothing, and no
-            ' message is shown.
-            ds = CreateDataSet("SELECT * FROM MstServerList WHERE IsPrimary = True")
-            If ds.Tables.Count > 0 Then
-                If strServerName <> "" OrElse ds.Tables(0).Rows.Count > 0 Then
-
-                    If strServerName <> "" Then
-                        dataSource = strServerName
-                        userId = strUID
-                        password = strPassword
-                        database = strdb
-                    Else
-                        dataSource = Trim(ds.Tables(0).Rows(0)("SQLDataSource"))
-                        userId = Trim(ds.Tables(0).Rows(0)("SQLUserID"))
-                        password = Trim(ds.Tables(0).Rows(0)("SQLPassword"))
-                        database = Trim(ds.Tables(0).Rows(0)("SQLDatabaseName"))
-                    End If
-
-                    constrSQL = "Persist Security Info=false;User ID=" & userId & ";password=" & password & ";Initial Catalog=" & database & ";Data Source=" & dataSource
-                    connSQL = New SqlConnection(constrSQL)
-
-                    If connSQL.State = ConnectionState.Closed Then connSQL.Open()
-                End If
+            If strServerName <> "" Then
+                ' The server that the pings of GetconnectionString chose.
+                dataSource = strServerName
+                userId = strUID
+                password = strPassword
+                database = strdb
+            Else
+                ' Before any ping, the first row flagged IsPrimary. With no such row, connSQL is left
+                ' as it was, possibly Nothing, and no message is shown.
+                ds = CreateDataSet("SELECT * FROM MstServerList WHERE IsPrimary = True")
+                If ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then Exit Try
+                dataSource = Trim(ds.Tables(0).Rows(0)("SQLDataSource"))
+                userId = Trim(ds.Tables(0).Rows(0)("SQLUserID"))
+                password = Trim(ds.Tables(0).Rows(0)("SQLPassword"))
+                database = Trim(ds.Tables(0).Rows(0)("SQLDatabaseName"))
             End If
+
+            constrSQL = "Persist Security Info=false;User ID=" & userId & ";password=" & password & ";Initial Catalog=" & database & ";Data Source=" & dataSource
+            connSQL = New SqlConnection(constrSQL)
+
+            If connSQL.State = ConnectionState.Closed Then connSQL.Open()
 
         Catch ex As Exception
             ' Connection failures are reported only by message box. connSQL may stay unopened
