@@ -200,12 +200,16 @@ Public Class EditUserTests
 
     <Fact>
     Public Sub SuspendLiftsThePoliciesAndReinitiateGivesThemBack()
-        TestDb.Exec("INSERT INTO UsrWindowsConfigRestriction(UsrAccountID_FK,WindowsPolicyID_FK,IsRestricted) VALUES('" & User & "',1,True)")
+        ' the Adolescent rows: policies 1, 3, 4, 7, 8, 9 and 10, not 2, 5 or 6
+        For Each id As Integer In {1, 3, 4, 7, 8, 9, 10}
+            TestDb.Exec("INSERT INTO UsrWindowsConfigRestriction(UsrAccountID_FK,WindowsPolicyID_FK,IsRestricted) VALUES('" & User & "'," & id & ",True)")
+        Next
         TestDb.Exec("INSERT INTO UsrProgramBlocked(UsrAccountID_FK,ProgramName) VALUES('" & User & "','game.exe')")
         SubmitDialog(Of frmSuspendRestrictions)("btnSuspendRestrictions", "cmbRestrictedDays", 2)
 
         Assert.Equal("2", TestDb.Scalar("SELECT RestrictionDays FROM UsrSuspendedRestriction WHERE UsrAccountID_FK='" & User & "'").ToString())
-        Assert.Equal(0, HkuValue(Explorer, "NoControlPanel"))
+        Assert.Equal("000000", OwnPolicies())
+        NotTheAccounts()
         Assert.Null(HkuValue(Explorer & "\DisallowRun", "0"))
         ' Edit again: the button now reads "Reinitiate Restrictions.."
         form = New frmEditUser()
@@ -213,7 +217,19 @@ Public Class EditUserTests
         Ctl(Of Button)(form, "btnSuspendRestrictions").PerformClick()
         Assert.Equal("game.exe", HkuValue(Explorer & "\DisallowRun", "0"))
         Assert.Equal(1, Count("UsrProgramBlocked", "UsrAccountID_FK='" & User & "' AND ProgramName='game.exe'"))
-        Assert.Equal(1, HkuValue(Explorer, "NoControlPanel"))
+        Assert.Equal("111111", OwnPolicies())
+        NotTheAccounts()
+    End Sub
+
+    ''' <summary>NoControlPanel, NoRun, NoAddRemove, NoWindowsUpdate, DisableTaskMgr and DisableCMD as written.</summary>
+    Private Shared Function OwnPolicies() As String
+        Return String.Concat({"NoControlPanel", "NoRun", "NoAddRemove", "NoWindowsUpdate"}.Select(Function(v) HkuValue(Explorer, v))) & HkuValue(PolicySystem, "DisableTaskMgr") & HkuValue(Cmd, "DisableCMD")
+    End Function
+
+    ''' <summary>Policies 2, 5 and 6, which the Adolescent rows do not restrict, stay unwritten.</summary>
+    Private Shared Sub NotTheAccounts()
+        Assert.All({"NoDrives", "NoSetTaskbar"}, Sub(v) Assert.Null(HkuValue(Explorer, v)))
+        Assert.Null(HkuValue(PolicySystem, "NoDispCPL"))
     End Sub
 
     <Fact>

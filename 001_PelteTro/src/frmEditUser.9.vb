@@ -268,23 +268,22 @@ Partial Public Class frmEditUser
         restrictedList = New DataSet
         Try
             Load_hv()
-            ' Rows are matched to policies by position, not by WindowsPolicyID_FK, so this ORDER
-            ' BY is required. Row 0 is NoControlPanel, row 1 NoDrives, and so on up to row 8,
-            ' DisableCMD. Rows 9 and 10 do nothing. A user with fewer rows, or with gaps in the
-            ' IDs, gets each flag applied to whichever policy sits at that row's position.
+            ' Each row picks its policy by WindowsPolicyID_FK (1 NoControlPanel ... 9 DisableCMD).
+            ' A policy without a row is left untouched. Policies 10 and 11 change nothing.
             strWindowsQuery = "SELECT * FROM UsrWindowsConfigRestriction WHERE UsrAccountID_FK = '" & Replace(strUserName, "'", "''") & "' ORDER BY WindowsPolicyID_FK"
             restrictedList = common.CreateDataSet(strWindowsQuery)
             If restrictedList.Tables.Count > 0 Then
                 If isSuspended = True Then
                     For countWindowsPolicy = 0 To restrictedList.Tables(0).Rows.Count - 1
-                        If countWindowsPolicy = 0 Then
+                        Dim intPolicyID As Integer = CInt(restrictedList.Tables(0).Rows(countWindowsPolicy)("WindowsPolicyID_FK"))
+                        If intPolicyID = 1 Then
                             ' Suspension passes each restricted flag to RegEnable. The branch
                             ' below passes the same flags to RegDisable.
                             Dim flagNoControlPanel As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoControlPanel Then
                                 RegEnable("NoControlPanel", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 1 Then
+                        ElseIf intPolicyID = 2 Then
                             Dim flagNoDrives As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoDrives Then
                                 ' The hive path is built from the strKeyName field, not from
@@ -292,59 +291,60 @@ Partial Public Class frmEditUser
                                 ' before the call.
                                 Disable_explorer("\software\Microsoft\Windows\CurrentVersion\Policies\explorer", True, Environment.ExpandEnvironmentVariables("%SystemDrive%") + "\Documents and Settings\" & strKeyName & "\NTUSER.DAT", Common.gUserName, 0, "NoDrives")
                             End If
-                        ElseIf countWindowsPolicy = 2 Then
+                        ElseIf intPolicyID = 3 Then
                             Dim flagNoRun As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoRun Then
                                 RegEnable("NoRun", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 3 Then
+                        ElseIf intPolicyID = 4 Then
                             Dim flagNoAddRemove As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoAddRemove Then
                                 RegEnable("NoAddRemove", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 4 Then
+                        ElseIf intPolicyID = 5 Then
                             Dim flagNoSetTaskbar As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoSetTaskbar Then
                                 RegEnable("NoSetTaskbar", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 5 Then
+                        ElseIf intPolicyID = 6 Then
                             Dim flagNoDispCPL As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoDispCPL Then
                                 RegEnable("NoDispCPL", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                             End If
 
-                        ElseIf countWindowsPolicy = 6 Then
+                        ElseIf intPolicyID = 7 Then
                             Dim flagNoWindowsUpdate As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoWindowsUpdate Then
                                 RegEnable("NoWindowsUpdate", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 7 Then
+                        ElseIf intPolicyID = 8 Then
                             Dim flagDisableTaskMgr As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagDisableTaskMgr Then
                                 RegEnable("DisableTaskMgr", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                             End If
 
-                        ElseIf countWindowsPolicy = 8 Then
+                        ElseIf intPolicyID = 9 Then
                             Dim flagDisableCMD As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagDisableCMD Then
                                 RegEnable("DisableCMD", "\Software\Policies\Microsoft\Windows\System")
                             End If
-                        ElseIf countWindowsPolicy = 9 Then
+                        ElseIf intPolicyID = 10 Then
                             ' Run Start-Up
-                        ElseIf countWindowsPolicy = 10 Then
+                        ElseIf intPolicyID = 11 Then
                             ' Run Once
 
                         End If
                     Next
                 Else
                     For countWindowsPolicy = 0 To restrictedList.Tables(0).Rows.Count - 1
-                        If countWindowsPolicy = 0 Then
+                        Dim intPolicyID As Integer = CInt(restrictedList.Tables(0).Rows(countWindowsPolicy)("WindowsPolicyID_FK"))
+                        If intPolicyID = 1 Then
                             Dim flagNoControlPanel As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoControlPanel Then
                                 RegDisable("NoControlPanel", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
 
-                        ElseIf countWindowsPolicy = 1 Then
+                        ElseIf intPolicyID = 2 Then
                             Dim flagNoDrives As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoDrives Then
                                 ' 67108863 is 2^26 − 1. NoDrives reads each of the low 26 bits as
@@ -353,48 +353,48 @@ Partial Public Class frmEditUser
                                 Disable_explorer("\software\Microsoft\Windows\CurrentVersion\Policies\explorer", True, Environment.ExpandEnvironmentVariables("%SystemDrive%") + "\Documents and Settings\" & strKeyName & "\NTUSER.DAT", Common.gUserName, 67108863, "NoDrives")
                             End If
 
-                        ElseIf countWindowsPolicy = 2 Then
+                        ElseIf intPolicyID = 3 Then
                             Dim flagNoRun As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoRun Then
                                 RegDisable("NoRun", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 3 Then
+                        ElseIf intPolicyID = 4 Then
                             Dim flagNoAddRemove As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoAddRemove Then
                                 RegDisable("NoAddRemove", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 4 Then
+                        ElseIf intPolicyID = 5 Then
                             Dim flagNoSetTaskbar As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoSetTaskbar Then
                                 RegDisable("NoSetTaskbar", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
-                        ElseIf countWindowsPolicy = 5 Then
+                        ElseIf intPolicyID = 6 Then
                             Dim flagNoDispCPL As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoDispCPL Then
                                 RegDisable("NoDispCPL", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                             End If
-                        ElseIf countWindowsPolicy = 6 Then
+                        ElseIf intPolicyID = 7 Then
                             Dim flagNoWindowsUpdate As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagNoWindowsUpdate Then
                                 RegDisable("NoWindowsUpdate", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
                             End If
 
-                        ElseIf countWindowsPolicy = 7 Then
+                        ElseIf intPolicyID = 8 Then
                             Dim flagDisableTaskMgr As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagDisableTaskMgr Then
                                 RegDisable("DisableTaskMgr", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
                             End If
 
-                        ElseIf countWindowsPolicy = 8 Then
+                        ElseIf intPolicyID = 9 Then
                             Dim flagDisableCMD As Boolean = Convert.ToBoolean(restrictedList.Tables(0).Rows(countWindowsPolicy)("IsRestricted"))
                             If flagDisableCMD Then
                                 RegDisable("DisableCMD", "\Software\Policies\Microsoft\Windows\System")
                             End If
 
-                        ElseIf countWindowsPolicy = 9 Then
+                        ElseIf intPolicyID = 10 Then
                             ' Run Start-Up
 
-                        ElseIf countWindowsPolicy = 10 Then
+                        ElseIf intPolicyID = 11 Then
                             ' Run Once
 
                         End If
