@@ -89,6 +89,7 @@ Public Class TalmeNoTests
                     XdoTool("key Return")
                 Next
                 If Not p.HasExited Then p.Kill()
+                Assert.Equal(0, p.ExitCode)
             End Using
         End Using
         ' The batch file runs on after TalmeNo has ended.

@@ -116,6 +116,7 @@ Public Class frmReports
         Try
             Dim frmAddRpt As New frmAddReport
             frmAddRpt.ShowDialog()
+            frmAddRpt.Dispose()
             ' Shown inside the main window, this form gets no Activated when the dialog closes.
             frmReports_Activated(sender, e)
 
@@ -170,6 +171,7 @@ Public Class frmReports
         Try
             Dim frmCrtRpt As New frmCreateReport
             frmCrtRpt.ShowDialog()
+            frmCrtRpt.Dispose()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -699,6 +699,9 @@ Public Class frmUninstall
             Shell(System.Windows.Forms.Application.StartupPath & "\Uninstall.bat", AppWinStyle.Hide)
             myf.Dispose()
         End If
+        ' The message boxes are owned by the main form, the hidden frmValidatePWD: disposed first, it
+        ' lets them go, so that their finalizers do not lay it out after End.
+        frmValidatePWD.Dispose()
         End
     End Sub
     ''' <summary>
