@@ -131,6 +131,7 @@ Public Class frmUser
 
         Dim frmEdit As New frmEditUser
         frmEdit.ShowDialog()
+        frmEdit.Dispose()
         PopulateUsers()
     End Sub
 
