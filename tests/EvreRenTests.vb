@@ -107,10 +107,6 @@ Public Class EvreRenTests
         Return CInt(TestDb.Scalar("SELECT Count(*) FROM " & Table & " WHERE UsrAccountID_FK='" & User & "'"))
     End Function
 
-    Private Shared Sub Run(ByVal File As String, ByVal Args As String)
-        Process.Start(New ProcessStartInfo(File, Args) With {.UseShellExecute = False}).WaitForExit()
-    End Sub
-
     ''' <summary>A browser process: a copy of sleep under the browser's name.</summary>
     Private Function RunBrowser(ByVal Name As String) As Process
         Dim Exe As String = Path.Combine(Home, Name)

@@ -58,13 +58,6 @@ Public Class PelteTroStartTests
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctrl, {EventArgs.Empty})
     End Sub
 
-    Private Shared Function Run(ByVal file As String, ByVal args As String) As Integer
-        Using p As Process = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False})
-            p.WaitForExit()
-            Return p.ExitCode
-        End Using
-    End Function
-
     ''' <summary>Puts the account running the tests into the Administrators group, or takes it out.</summary>
     Private Shared Sub SetAdministrator(ByVal member As Boolean)
         Run("groupadd", "-f Administrators")

@@ -7,13 +7,6 @@ Imports Xunit
 ''' </summary>
 Public Class WindowsTests
 
-    Private Shared Function Run(ByVal file As String, ByVal args As String) As Integer
-        Using p As Process = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False})
-            p.WaitForExit()
-            Return p.ExitCode
-        End Using
-    End Function
-
     <Fact>
     Public Sub CheckUserTellsAdministratorsFromOtherAccounts()
         Dim madeGroup As Boolean = Run("getent", "group Administrators") <> 0
