@@ -215,12 +215,14 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Application.Exit closes every open form, MDI children included.
+    ''' Application.Exit closes every open form, MDI children included; End then ends the process,
+    ''' as an open dialog's own loop takes the quit request and the main loop would wait on.
     ''' </summary>
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         GC.Collect()
         niPCS.Dispose()
         Application.Exit()
+        End
     End Sub
 
     ''' <summary>
