@@ -227,8 +227,9 @@ Namespace C1.Win.C1FlexGrid.Classic
         ''' <summary>Rows as high as the font needs, lowered so that every row fits (the grid does not scroll).</summary>
         Private ReadOnly Property RowHeight As Integer
             Get
+                Dim natural As Integer = Math.Max(Font.Height + 2, 17)
                 Dim fit As Integer = ClientSize.Height \ Math.Max(mRows, 1)
-                Return If(fit > 0, Math.Min(Math.Max(Font.Height + 2, 17), fit), Math.Max(Font.Height + 2, 17))
+                Return If(fit > 0, Math.Min(natural, fit), natural)
             End Get
         End Property
 
