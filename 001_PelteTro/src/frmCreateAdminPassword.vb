@@ -16,22 +16,26 @@ Public Class frmCreateAdminPassword
     '---------------------------------- Paint Custom Image -------------------------------------
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
 
+        Using fntOK As New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), brOK As New System.Drawing.SolidBrush(Color.White)
         With e
             .Graphics.DrawString("Continue", _
-                           New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), _
-                           New System.Drawing.SolidBrush(Color.White), _
-                           .ClipRectangle.X + 40, .ClipRectangle.Y + 8)
+                           fntOK, _
+                           brOK, _
+                           40, 8)
         End With
+        End Using
 
     End Sub
     '!!!! paint on the cancel button
     Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+        Using fntCancel As New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), brCancel As New System.Drawing.SolidBrush(Color.White)
         With e
             .Graphics.DrawString("Cancel", _
-                           New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), _
-                           New System.Drawing.SolidBrush(Color.White), _
-                           .ClipRectangle.X + 40, .ClipRectangle.Y + 8)
+                           fntCancel, _
+                           brCancel, _
+                           40, 8)
         End With
+        End Using
 
     End Sub
     '--------------------- Mouse Hover Effect for OK button -------------------------------------
@@ -119,6 +123,7 @@ Public Class frmCreateAdminPassword
 
         Catch ex As Exception
             Common.ErrorLog("", System.Environment.MachineName, Me.Name, "pbxOK_Click", ex.Message)
+            objCommon.MessageShow_Error("Admin password could not be created. " & ex.Message)
         Finally
             Me.Cursor = Cursors.Default
         End Try
