@@ -66,7 +66,7 @@ Partial Public Class frmEditUser
             If Not qBlockProgramForThis = "" Then
                 dsoResetProgramSettings = common.CreateDataSet(qBlockProgramForThis)
                 For intResetProgramSettings = 0 To dsoResetProgramSettings.Tables(0).Rows.Count - 1
-                    strResetProgramSettings = "Insert Into UsrProgramBlocked(UsrAccountID_FK,ProgramName) values('" & Replace(username.Trim, "'", "''") & "','" & dsoResetProgramSettings.Tables(0).Rows(intResetProgramSettings).Item("Program") & "')"
+                    strResetProgramSettings = "Insert Into UsrProgramBlocked(UsrAccountID_FK,ProgramName) values('" & Replace(username.Trim, "'", "''") & "','" & Replace(Convert.ToString(dsoResetProgramSettings.Tables(0).Rows(intResetProgramSettings).Item("Program")), "'", "''") & "')"
                     common.ExecuteDML(strResetProgramSettings)
                 Next
             End If
@@ -95,10 +95,10 @@ Partial Public Class frmEditUser
             ChangeKeyName(ProfName)
             Me.SaveSuspendedProgramAccess(ProfName, False)
             Me.SetSuspendWindowsPolicyForRespectiveUsers(ProfName, False)
-            Me.ChangeKeyName()
         Catch ex As Exception
             Common.ErrorLog("", Environment.MachineName, Me.Name, "DefaultReset", ex.Message)
         Finally
+            Me.ChangeKeyName()
             GC.Collect()
         End Try
     End Sub

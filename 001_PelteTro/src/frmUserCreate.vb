@@ -678,7 +678,7 @@ Public Class frmUserCreate
             If strOperator <> "" Then
                 ds = objCommon.CreateDataSet(strOperator)
                 For i = 0 To ds.Tables(0).Rows.Count - 1
-                    strSQLInsert = "Insert Into UsrProgramBlocked(UsrAccountID_FK,ProgramName) values('" & SqlText(username.Trim) & "','" & ds.Tables(0).Rows(i).Item("Program") & "')"
+                    strSQLInsert = "Insert Into UsrProgramBlocked(UsrAccountID_FK,ProgramName) values('" & SqlText(username.Trim) & "','" & SqlText(ds.Tables(0).Rows(i).Item("Program").ToString) & "')"
                     objCommon.ExecuteDML(strSQLInsert)
                 Next
             End If
