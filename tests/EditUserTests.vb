@@ -214,7 +214,14 @@ Public Class EditUserTests
         ' Edit again: the button now reads "Reinitiate Restrictions.."
         form = New frmEditUser()
         form.Show()
+        Dim log As String = IO.Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("WINDOWS_HOST_LOG", log)
+        Run("useradd", User)
         Ctl(Of Button)(form, "btnSuspendRestrictions").PerformClick()
+        Run("userdel", User)
+        Environment.SetEnvironmentVariable("WINDOWS_HOST_LOG", Nothing)
+        ' with no hours saved the account gets the hours "none", not the password "none"
+        Assert.Contains("net user " & User & " /times:none", IO.File.ReadAllText(log))
         Assert.Equal("game.exe", HkuValue(Explorer & "\DisallowRun", "0"))
         Assert.Equal(1, Count("UsrProgramBlocked", "UsrAccountID_FK='" & User & "' AND ProgramName='game.exe'"))
         Assert.Equal("111111", OwnPolicies())

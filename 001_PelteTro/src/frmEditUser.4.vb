@@ -165,7 +165,7 @@ Partial Public Class frmEditUser
             oProcess.StartInfo.FileName = "net.exe"
             strComputerUsage = GetUserComputerUsage(strUserName)
             ' GetUserComputerUsage returns " " when no hours are set, which the Trim test catches.
-            strComputerUsage = IIf(strComputerUsage.Trim = "", " none", strComputerUsage)
+            strComputerUsage = IIf(strComputerUsage.Trim = "", "none", strComputerUsage)
             oProcess.StartInfo.Arguments = "user " & QuoteArgument(strUserName) & " /times:" & strComputerUsage
             oProcess.StartInfo.UseShellExecute = False
             oProcess.StartInfo.RedirectStandardOutput = True
@@ -177,9 +177,9 @@ Partial Public Class frmEditUser
             Console.WriteLine(oProcess.StandardOutput.ReadToEnd)
             oProcess.WaitForExit()
             iExCode = oProcess.ExitCode
-            If iExCode > 0 And oProcess.HasExited = False Then
+            If iExCode > 0 Then
                 iMyResult = 1
-                oProcess.Kill()
+                If oProcess.HasExited = False Then oProcess.Kill()
                 MessageBox.Show("Failed to update the login hours for the user:" & strUserName & "...", strUserName & "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 iMyResult = 0
@@ -216,9 +216,9 @@ Partial Public Class frmEditUser
             Console.WriteLine(oProcess.StandardOutput.ReadToEnd)
             oProcess.WaitForExit()
             iExCode = oProcess.ExitCode
-            If iExCode > 0 And oProcess.HasExited = False Then
+            If iExCode > 0 Then
                 iMyResult = 1
-                oProcess.Kill()
+                If oProcess.HasExited = False Then oProcess.Kill()
                 MessageBox.Show("Failed to update the Password for the user:" & strUserName & "...", strUserName & "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 iMyResult = 0
@@ -254,9 +254,9 @@ Partial Public Class frmEditUser
             Console.WriteLine(oProcess.StandardOutput.ReadToEnd)
             oProcess.WaitForExit()
             iExCode = oProcess.ExitCode
-            If iExCode > 0 And oProcess.HasExited = False Then
+            If iExCode > 0 Then
                 iMyResult = 1
-                oProcess.Kill()
+                If oProcess.HasExited = False Then oProcess.Kill()
                 MessageBox.Show("Failed to update the Password for the user:" & strUserName & "...", strUserName & "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 iMyResult = 0
@@ -290,9 +290,9 @@ Partial Public Class frmEditUser
             Console.WriteLine(oProcess.StandardOutput.ReadToEnd)
             oProcess.WaitForExit()
             iExCode = oProcess.ExitCode
-            If iExCode > 0 And oProcess.HasExited = False Then
+            If iExCode > 0 Then
                 iMyResult = 1
-                oProcess.Kill()
+                If oProcess.HasExited = False Then oProcess.Kill()
                 MessageBox.Show("Failed to update the Password for the user:" & strUserName & "...", strUserName & "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 iMyResult = 0
@@ -494,15 +494,15 @@ Partial Public Class frmEditUser
                                         For l3 = 0 To dr2.GetUpperBound(0)
                                             TreeView2.Nodes(tr1).Nodes(tr2).Nodes(tr3).Nodes.Add(dr2(l3).Item("CategoryID").ToString, dr2(l3).Item("CategoryDescription").ToString)
                                         Next
-                                        tr3 = tr3 + 1
                                     End If
+                                    tr3 = tr3 + 1
                                 Next
-                                tr2 = tr2 + 1
                             End If
+                            tr2 = tr2 + 1
                         Next
 
-                        tr1 = tr1 + 1
                     End If
+                    tr1 = tr1 + 1
 
                 End If
             Next
