@@ -181,7 +181,7 @@ Partial Public Class frmEditUser
                 strExeFileIcon = strActualDir & "\" & System.IO.Path.GetFileName(NodeName)
                 If Not System.IO.Path.GetExtension(NodeName).ToString.Trim = ".ini" Then
                     strExeFile = FindExeOf(System.IO.Path.GetFullPath(NodeName).ToString)
-                    If strExeFile.Trim.EndsWith(".exe", StringComparison.CurrentCultureIgnoreCase) Then
+                    If strExeFile IsNot Nothing AndAlso strExeFile.Trim.EndsWith(".exe", StringComparison.CurrentCultureIgnoreCase) Then
                         subNodeUNC = nod.Nodes.Add("3", System.IO.Path.GetFileNameWithoutExtension(NodeName), nod.ImageIndex, nod.SelectedImageIndex)
                         subNodeUNC.Tag = ItemType.File
                         ' Name holds the shortcut path and ToolTipText the resolved exe.
@@ -219,7 +219,7 @@ Partial Public Class frmEditUser
                         strDirFilePath = strActualDir & "\" & System.IO.Path.GetFileName(NodeFileName)
                         If Not System.IO.Path.GetExtension(NodeFileName).ToString.Trim = ".ini" Then
                             strDirExeFile = FindExeOf(System.IO.Path.GetFullPath(NodeFileName).ToString.ToLower)
-                            If strDirExeFile.Trim.EndsWith(".exe", StringComparison.CurrentCultureIgnoreCase) Then
+                            If strDirExeFile IsNot Nothing AndAlso strDirExeFile.Trim.EndsWith(".exe", StringComparison.CurrentCultureIgnoreCase) Then
                                 bLoadFolder = True
                                 GoTo L1
                             Else : bLoadFolder = False
@@ -426,9 +426,9 @@ Jump:           If tNodeParent.Tag <> "0" Then ChangeAccess(tNodeParent, "Child"
     Private Sub tmrProgramAccess_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrProgramAccess.Tick
         Try
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            If pbProgramList.Value >= 0 Then
+            If pbProgramList.Value < pbProgramList.Maximum Then
                 pbProgramList.PerformStep()
-            ElseIf pbProgramList.Value >= 200 Then
+            Else
                 pbProgramList.Enabled = False
                 tmrProgramAccess.Enabled = False
                 System.Windows.Forms.Cursor.Current = Cursors.Arrow
