@@ -190,6 +190,7 @@ Partial Public Class frmEditUser
         Dim bWindowsLoginPolicy As Boolean = False
         Dim bWindowsLoginPolicy_Account As Boolean = False
         Dim Administrator_Account_Changed As Boolean = True
+        Dim bAccountUpdated As Boolean = False
         Try
             ' Passwords are compared after trimming. Empty leaves the Windows password unchanged.
             ' One or two characters are rejected. Three or more are applied below.
@@ -210,7 +211,7 @@ Partial Public Class frmEditUser
             If blnFlag = True Then
 
                 If Administrator_Account_Changed = True Then
-                    If gProfileID <> old_ProfileID Then
+                    If ProfileID <> old_ProfileID Then
                         If MessageBox.Show("You are about to change the User Profile configuration settings, please confirm this change by clicking on " & Chr(34) & "Yes" & Chr(34) & " to proceed." _
                                             , "Child Safe Solutions - Manage User", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification) = DialogResult.No Then
                             Exit Sub
@@ -233,9 +234,9 @@ Partial Public Class frmEditUser
                     ' Profile change is detected by comparing old_ProfileID, captured at load,
                     ' with ProfileID. A change resets the account to that profile's defaults. An
                     ' unchanged profile keeps the per-user edits made on this form.
-                    If (gUserType.Trim = "Administrators" And Val(ProfileID) = 1 Or Val(ProfileID) = 2 Or Val(ProfileID) = 3 Or Val(ProfileID) = 4 Or Val(ProfileID) = 6) Then
+                    If (gUserType.Trim = "Administrators" And (Val(ProfileID) = 1 Or Val(ProfileID) = 2 Or Val(ProfileID) = 3 Or Val(ProfileID) = 4 Or Val(ProfileID) = 6)) Then
                         SetUserAccount_type_delete_account(gUserName, "Administrators", "Users")
-                    ElseIf (gUserType.Trim = "Users" And Val(ProfileID) = 5 Or Val(ProfileID) = 7) Then
+                    ElseIf (gUserType.Trim = "Users" And (Val(ProfileID) = 5 Or Val(ProfileID) = 7)) Then
                         SetUserAccount_type_delete_account(gUserName, "Users", "Administrators")
                         If OSInfo.OSInfo.GetOSName.ToUpper = "WINDOWS XP" Then
                             common.PermissionSet(True, gUserName, Application.StartupPath() & "\Database\PCS.mdb")
@@ -312,6 +313,7 @@ Partial Public Class frmEditUser
                     Else
                         SaveSuspendedProgramAccess(gUserName, False)
                     End If
+                    bAccountUpdated = True
                     MessageBox.Show("Account has been updated successfully!", "Manage User", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                     Me.Close()
 
@@ -326,8 +328,10 @@ Partial Public Class frmEditUser
             common.MessageShow_Error(ex.Message)
         Finally
             GC.Collect()
-            isLockedSaved = False
-            isSuspendSaved = False
+            If bAccountUpdated = True Then
+                isLockedSaved = False
+                isSuspendSaved = False
+            End If
             Cursor.Current = Cursors.Arrow
         End Try
     End Sub
