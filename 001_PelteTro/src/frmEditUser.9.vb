@@ -37,12 +37,12 @@ Partial Public Class frmEditUser
                 For i = 0 To dsBypass.Tables(0).Rows.Count - 1
                     ' The stripped form is used only for matching. The raw entry plus ";" is what
                     ' goes into ProxyOverride.
-                    bypass_Keywords = dsBypass.Tables(0).Rows(i)("bypass_Keywords").ToString().Trim().Replace("*", "").Replace(".", "")
+                    bypass_Keywords = dsBypass.Tables(0).Rows(i)("bypass_Keywords").ToString().ToLower().Trim().Replace("http://", "").Replace("www", "").Replace("/", "").Replace("*", "").Replace(".", "")
                     strbypassKeywordslist = strbypassKeywordslist & dsBypass.Tables(0).Rows(i)("bypass_Keywords").ToString() & ";"
                     For j = 0 To dsurlkeywords.Tables(0).Rows.Count - 1
                         strKeywords = dsurlkeywords.Tables(0).Rows(j)("CategoryDescription").ToString().ToLower().Trim().Replace("http://", "").Replace("www", "").Replace("/", "").Split("."c)
                         For k = 0 To UBound(strKeywords)
-                            If bypass_Keywords = strKeywords(k) Then
+                            If bypass_Keywords = strKeywords(k) OrElse bypass_Keywords = String.Join("", strKeywords) Then
                                 Dim strURL As String = dsBypass.Tables(0).Rows(i)("bypass_Keywords").ToString() & ";"
                                 strbypassKeywordslist = strbypassKeywordslist.Replace(strURL, "")
                             End If
@@ -68,6 +68,7 @@ Partial Public Class frmEditUser
                         If Regsubkey Is Nothing Then
                             Regsubkey = usersystemroot.CreateSubKey(subKeyControlPanel)
                         End If
+                        Regsubkey.Close()
                         Regsubkey = usersystemroot.OpenSubKey(subKeyProgramControl, True)
                         If Regsubkey Is Nothing Then
                             Regsubkey = usersystemroot.CreateSubKey(subKeyProgramControl)
@@ -446,6 +447,7 @@ Partial Public Class frmEditUser
             Else
                 RestrictionSetStatus = 0
             End If
+            objProcess.Dispose()
             If System.IO.File.Exists(batFilePath) Then
                 System.IO.File.Delete(batFilePath)
             End If
