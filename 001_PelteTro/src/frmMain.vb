@@ -87,34 +87,34 @@ Public Class frmMain
 
     Private Sub pbxHome_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxHome.Paint
         ' The label is drawn on top of the image at every paint, so swapping the image on hover
-        ' keeps the text. With a clip covering the whole 130x33 box, the text starts at (40, 8).
-        e.Graphics.DrawString("Home", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-                              New SolidBrush(Color.White), e.ClipRectangle.X + 40, _
-                              e.ClipRectangle.Y + 8)
+        ' keeps the text. The text starts at (40, 8) of the box.
+        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Home", labelFont, labelBrush, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxReport_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxReport.Paint
-        e.Graphics.DrawString("Reports", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-                              New SolidBrush(Color.White), e.ClipRectangle.X + 40, _
-                              e.ClipRectangle.Y + 8)
+        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Reports", labelFont, labelBrush, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxOptions_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOptions.Paint
-        e.Graphics.DrawString("Options", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-                              New SolidBrush(Color.White), e.ClipRectangle.X + 40, _
-                              e.ClipRectangle.Y + 8)
+        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Options", labelFont, labelBrush, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxSupport_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxSupport.Paint
-        e.Graphics.DrawString("Support", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-                              New SolidBrush(Color.White), e.ClipRectangle.X + 40, _
-                              e.ClipRectangle.Y + 8)
+        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Support", labelFont, labelBrush, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxHelp_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxHelp.Paint
-        e.Graphics.DrawString("Help", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-                              New SolidBrush(Color.White), e.ClipRectangle.X + 40, _
-                              e.ClipRectangle.Y + 8)
+        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Help", labelFont, labelBrush, 40, 8)
+        End Using
     End Sub
 
     ''' <summary>
