@@ -144,7 +144,9 @@ Public Class frmReports
 
         ' The caption is painted over the image on each paint, so it stays visible when the hover
         ' image is swapped.
-        e.Graphics.DrawString("Add Scheduled Report", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Add Scheduled Report", fnt, br, 40, 8)
+        End Using
 
     End Sub
 
@@ -162,7 +164,9 @@ Public Class frmReports
 
     Private Sub pbxRemoveReport_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxRemoveReport.Paint
 
-        e.Graphics.DrawString("Remove Scheduled Report", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Remove Scheduled Report", fnt, br, 40, 8)
+        End Using
 
     End Sub
 
@@ -315,24 +319,24 @@ Public Class frmReports
         Try
             If strReportType.Contains("Computer") Then
                 dt1 = New DataTable("UsrLogInMaster")
-                strSQL = "Select format(LogInDate,'dd/mm/yyyy') as UsedDate, format(sum(LogOutDate-LogInDate),'hh:mm:ss') as UsedTime From UsrLogInMaster "
+                strSQL = "Select format(LogInDate,'dd/mm/yyyy') as UsedDate, format(sum(LogOutDate-LogInDate),'hh:mm:ss') as UsedTime From UsrLogInMaster Where 1=1" & PeriodSQL("LogInDate", strReportFromDate, strReportToDate) & " "
                 ' The account is in GROUP BY, so HAVING on it keeps only that account's groups.
                 strSQL = strSQL & "group by UsrAccountID_FK,format(LogInDate,'dd/mm/yyyy') having(UsrAccountID_FK) = '" & strUserSQL & "'"
-                strSQL_body = "Select FORMAT(LogInDate,'dd/mm/yyyy') as LogInDate,FORMAT(LogInDate,'HH:mm:ss') as FromTime,FORMAT(LogOutDate,'HH:mm:ss') as ToTime From UsrLogInMaster Where UsrAccountID_FK = '" & strUserSQL & "'"
+                strSQL_body = "Select FORMAT(LogInDate,'dd/mm/yyyy') as LogInDate,FORMAT(LogInDate,'HH:mm:ss') as FromTime,FORMAT(LogOutDate,'HH:mm:ss') as ToTime From UsrLogInMaster Where UsrAccountID_FK = '" & strUserSQL & "'" & PeriodSQL("LogInDate", strReportFromDate, strReportToDate)
 
             ElseIf strReportType.Contains("Website") Then
                 dt1 = New DataTable("UsrInternetTransactionDetail")
-                strSQL = "Select SiteName, count(SiteName) as NoOfVisits From UsrInternetTransactionDetail "
+                strSQL = "Select SiteName, count(SiteName) as NoOfVisits From UsrInternetTransactionDetail Where 1=1" & PeriodSQL("UsedDateTime", strReportFromDate, strReportToDate) & " "
                 strSQL = strSQL & "group by UsrAccountID_FK,SiteName having(UsrAccountID_FK) = '" & strUserSQL & "'"
                 ' DISTINCT merges visits to the same site at the same date and second into one
                 ' row.
-                strSQL_body = "Select distinct SiteName,FORMAT(UsedDateTime,'dd/mm/yyyy') as VisitedDate,FORMAT(UsedDateTime,'HH:mm:ss') as VisitedTime From UsrInternetTransactionDetail Where UsrAccountID_FK = '" & strUserSQL & "'"
+                strSQL_body = "Select distinct SiteName,FORMAT(UsedDateTime,'dd/mm/yyyy') as VisitedDate,FORMAT(UsedDateTime,'HH:mm:ss') as VisitedTime From UsrInternetTransactionDetail Where UsrAccountID_FK = '" & strUserSQL & "'" & PeriodSQL("UsedDateTime", strReportFromDate, strReportToDate)
 
             ElseIf strReportType.Contains("Program") Then
                 dt1 = New DataTable("UsrProgramTransactionDetail")
-                strSQL = "Select ProgramName, Format(sum(EndDateTime-StartDateTime),'hh:mm:ss') as TotalTime From UsrProgramTransactionDetail "
+                strSQL = "Select ProgramName, Format(Int(sum(EndDateTime-StartDateTime)*24),'00') & Format(sum(EndDateTime-StartDateTime),':nn:ss') as TotalTime From UsrProgramTransactionDetail Where 1=1" & PeriodSQL("StartDateTime", strReportFromDate, strReportToDate) & " "
                 strSQL = strSQL & "group by UsrAccountID_FK,ProgramName having(UsrAccountID_FK) = '" & strUserSQL & "'"
-                strSQL_body = "Select FORMAT(UsageDate,'dd/mm/yyyy') as UsedDate, FORMAT(StartDateTime,'HH:mm:ss') as FromTime, FORMAT(EndDateTime,'HH:mm:ss') as ToTime, ProgramName From UsrProgramTransactionDetail Where UsrAccountID_FK = '" & strUserSQL & "'"
+                strSQL_body = "Select FORMAT(UsageDate,'dd/mm/yyyy') as UsedDate, FORMAT(StartDateTime,'HH:mm:ss') as FromTime, FORMAT(EndDateTime,'HH:mm:ss') as ToTime, ProgramName From UsrProgramTransactionDetail Where UsrAccountID_FK = '" & strUserSQL & "'" & PeriodSQL("StartDateTime", strReportFromDate, strReportToDate)
 
             End If
 
@@ -356,7 +360,7 @@ Public Class frmReports
             strHtml.Append("TH{font-family:verdana;font-weight:bold;font-size:13px;color:#FFFFFF;background-color:#0069B9;white-space:nowrap;text-align:left; }")
             strHtml.Append("</STYLE>")
 
-            strHtml.Append("<HEAD><BASE TARGET=_blank><TITLE>Child Safe Parental Controls Report</TITLE><META http-equiv=""content-type"" content=""text/html; charset=ISO-8859-1""></HEAD>")
+            strHtml.Append("<HEAD><BASE TARGET=_blank><TITLE>Child Safe Parental Controls Report</TITLE><META http-equiv=""content-type"" content=""text/html; charset=UTF-8""></HEAD>")
             strHtml.Append("<BODY BGCOLOR=#FFFFFF TEXT=#000000 LINK=""#0000ee"" ALINK=""#0000ee"" VLINK=""#551a8b"">")
             strHtml.Append("<TABLE WIDTH=100% BORDER=0 bordercolor='#0069B9' CELLSPACING=0 CELLPADDING=0 ALIGN=CENTER>")
 
@@ -412,7 +416,7 @@ Public Class frmReports
             If strReportType.Contains("Computer") Then
                 strHtml.Append("<TABLE BORDER=0 CELLSPACING=0 CELLPADDING=0 ALIGN=CENTER><CAPTION><FONT FACE=Verdana COLOR=#B90069 >" & HtmlText(strReportUserName) & " was logged on to this computer during the following time periods:</FONT><BR><BR></CAPTION>")
             ElseIf strReportType.Contains("Website") Then
-                strHtml.Append("<TABLE BORDER=0 CELLSPACING=0 CELLPADDING=0 ALIGN=CENTER><CAPTION><FONT FACE=Verdana COLOR=#B90069 >" & HtmlText(strReportUserName) & " was logged on to this computer during the following time periods:</FONT><BR><BR></CAPTION>")
+                strHtml.Append("<TABLE BORDER=0 CELLSPACING=0 CELLPADDING=0 ALIGN=CENTER><CAPTION><FONT FACE=Verdana COLOR=#B90069 >" & HtmlText(strReportUserName) & " visited the following Websites during the dates and times indicated:</FONT><BR><BR></CAPTION>")
             ElseIf strReportType.Contains("Program") Then
                 strHtml.Append("<TABLE BORDER=0 CELLSPACING=0 CELLPADDING=0 ALIGN=CENTER><CAPTION><FONT FACE=Verdana COLOR=#B90069 >" & HtmlText(strReportUserName) & " used the following Programs during the dates and times indicated:</FONT><BR><BR></CAPTION>")
             End If
@@ -475,6 +479,17 @@ Public Class frmReports
     Private Shared Function HtmlText(ByVal value As Object) As String
         If value Is Nothing OrElse IsDBNull(value) Then Return ""
         Return WebUtility.HtmlEncode(Convert.ToString(value))
+    End Function
+
+    ''' <summary>
+    ''' Conditions limiting strColumn to the report period, each starting with " And "; an empty
+    ''' date adds no limit on that side. The end date is inclusive.
+    ''' </summary>
+    Friend Shared Function PeriodSQL(ByVal strColumn As String, ByVal strFrom As String, ByVal strTo As String) As String
+        Dim strCond As String = ""
+        If strFrom <> "" Then strCond = " And " & strColumn & " >= #" & strFrom & "#"
+        If strTo <> "" Then strCond = strCond & " And " & strColumn & " < #" & strTo & "# + 1"
+        Return strCond
     End Function
 
     Private Sub GetGridRowItem(ByVal i As Integer)

@@ -6,7 +6,7 @@
 ' Only the Jet constructs that the suite's SQL uses are translated:
 '   #date# literals, DELETE * FROM, Yes/No/True/False, [bracketed names], "text" literals, ? parameters,
 '   Format(x,'fmt') with VBA date formats, Now / Now() / Date(), DateDiff, DateAdd, IsNull, IIf, UCase,
-'   LCase, and a text value written into or compared with a DATETIME or YESNO column (converted as
+'   LCase, Int, the text join &, and a text value written into or compared with a DATETIME or YESNO column (converted as
 '   Jet converts it). Parenthesised joins, FROM(table), HAVING(x) and date subtraction inside Sum()
 '   are SQLite already.
 Imports System.Globalization
@@ -17,7 +17,7 @@ Friend Module JetSql
 
     Private ReadOnly Renamed As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
         {"format", "jet_format"}, {"datediff", "jet_datediff"}, {"dateadd", "jet_dateadd"},
-        {"now", "jet_now"}, {"date", "jet_date"}, {"isnull", "jet_isnull"},
+        {"now", "jet_now"}, {"date", "jet_date"}, {"isnull", "jet_isnull"}, {"int", "jet_int"},
         {"ucase", "upper"}, {"lcase", "lower"}}
 
     Private ReadOnly Schemas As New Dictionary(Of String, Dictionary(Of String, String))(StringComparer.Ordinal)
@@ -48,7 +48,7 @@ Friend Module JetSql
         If registered Then Return
         registered = True
         For Each t As Type In {GetType(JetFormatFn), GetType(JetDateDiffFn), GetType(JetDateAddFn),
-                               GetType(JetNowFn), GetType(JetDateFn), GetType(JetIsNullFn)}
+                               GetType(JetNowFn), GetType(JetDateFn), GetType(JetIsNullFn), GetType(JetIntFn)}
             SqliteFunction.RegisterFunction(t)
         Next
     End Sub
@@ -93,6 +93,8 @@ Friend Module JetSql
                 Case Kind.Param
                     out.Add(New Tok(Kind.Param, "@p" & nParam))
                     nParam += 1
+                Case Kind.Symbol
+                    out.Add(If(t.S = "&", New Tok(Kind.Symbol, "||"), t))
                 Case Else
                     out.Add(t)
             End Select
@@ -445,6 +447,16 @@ Friend Module JetSql
         Inherits SqliteFunction
         Public Overrides Function Invoke(args() As Object) As Object
             Return DateTime.Today.ToOADate()
+        End Function
+    End Class
+
+    ''' <summary>Int(x): the whole number at or below x.</summary>
+    <SqliteFunction(Name:="jet_int", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Private Class JetIntFn
+        Inherits SqliteFunction
+        Public Overrides Function Invoke(args() As Object) As Object
+            If TypeOf args(0) Is DBNull Then Return DBNull.Value
+            Return Math.Floor(Convert.ToDouble(args(0), CultureInfo.InvariantCulture))
         End Function
     End Class
 
