@@ -16,6 +16,7 @@ Public Class frmRestrictedSites
     Dim bPaint As Boolean = True
 
     Private Declare Function GetCurrentProcess Lib "kernel32" () As IntPtr
+    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As IntPtr) As Integer
     Private Declare Function OpenProcessToken Lib "advapi32" ( _
         ByVal ProcessHandle As IntPtr, _
         ByVal DesiredAccess As UInt32, _
@@ -251,8 +252,8 @@ Public Class frmRestrictedSites
     End Sub
 
     Private Sub dgvWebSites_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvWebSites.CellClick
-        Dim selectedRow As Integer = dgvWebSites.CurrentRow.Index
         Try
+            Dim selectedRow As Integer = dgvWebSites.CurrentRow.Index
             ' Column 2 holds UsrSiteListID and column 1 holds the site name, as laid out by the
             ' bound table.
             UsrSiteListID = Trim(dgvWebSites.Item(2, selectedRow).Value.ToString())
@@ -265,7 +266,12 @@ Public Class frmRestrictedSites
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        InsertToDB(dtWebSites)
+        Try
+            InsertToDB(dtWebSites)
+        Catch ex As Exception
+            objCommon.MessageShow_Error("The website list could not be saved. " & ex.Message)
+            Exit Sub
+        End Try
         Me.Dispose()
     End Sub
 
@@ -312,6 +318,7 @@ Public Class frmRestrictedSites
 
         Catch ex As Exception
             Common.ErrorLog("", Environment.MachineName, Me.Name, "InsertToDB", ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -405,7 +412,8 @@ Public Class frmRestrictedSites
                     ' is unloaded only after both keys are closed.
                     load_reg(ip_path, strKeyName)
                     Dim localKey As RegistryKey = Registry.Users
-                    Dim Key As RegistryKey
+                    Dim Key As RegistryKey = Nothing
+                    Try
                     Key = localKey.OpenSubKey(path, True)
                     If Key Is Nothing Then
                         Key = localKey.CreateSubKey(path)
@@ -424,9 +432,11 @@ Public Class frmRestrictedSites
                     ' Hosts matching an entry in ProxyOverride skip that proxy.
                     Key.SetValue("ProxyServer", "ftp=127.0.0.1:8080;http=127.0.0.1:8080", RegistryValueKind.String)
                     Key.SetValue("ProxyOverride", strProxyOverride, RegistryValueKind.String)
-                    Key.Close()
+                    Finally
+                    If Key IsNot Nothing Then Key.Close()
                     localKey.Close()
                     unload_reg(strKeyName, True)
+                    End Try
                 End If
             Catch ex As Exception
                 Common.ErrorLog("", Environment.MachineName, Me.Name, "RegistryEntryForInternetBlock", ex.Message)
@@ -452,6 +462,7 @@ Public Class frmRestrictedSites
         ' These calls return 0 on failure. Win32Exception with no argument reads the last Win32
         ' error set by the call.
         If ErrorNumber = 0 Then Throw New System.ComponentModel.Win32Exception()
+        Try
 
         ErrorNumber = LookupPrivilegeValue("", _
                       SE_RESTORE_NAME, _
@@ -482,6 +493,10 @@ Public Class frmRestrictedSites
                   TP2, TP2.Size(), PreviousState, RetLen)
         Me.bRegistryHive = True
         If ErrorNumber = 0 Then Throw New System.ComponentModel.Win32Exception()
+        Finally
+            CloseHandle(MyToken)
+            MyToken = IntPtr.Zero
+        End Try
     End Sub
 
     Private Sub load_reg(ByVal ip_path As String, ByVal strKeyName As String)
@@ -497,7 +512,7 @@ Public Class frmRestrictedSites
         If enable = True Then
             Dim bResult As Integer = RegUnLoadKey(HKEY_USERS, strKeyName)
             If bResult <> 0 Then
-                Throw New System.ComponentModel.Win32Exception()
+                Throw New System.ComponentModel.Win32Exception(bResult)
             End If
         End If
         hBlob = Nothing

@@ -1,5 +1,5 @@
-/* Stand-in for Windows' kernel32 (built as libkernel32.so): GetCurrentProcess, as declared in
-   001 frmEditUser.vb/frmRestrictedSites.vb, 005 Installer1.vb and 007 frmUninstall.vb, and
+/* Stand-in for Windows' kernel32 (built as libkernel32.so): GetCurrentProcess and CloseHandle, as
+   declared in 001 frmEditUser.vb/frmRestrictedSites.vb, 005 Installer1.vb and 007 frmUninstall.vb, and
    ProcessIdToSessionId, as declared in 002 FrmMain.7.vb. */
 #include <stdio.h>
 #include <sys/stat.h>
@@ -8,6 +8,13 @@
 void *GetCurrentProcess(void)
 {
     return (void *)-1;
+}
+
+/* The token handles of advapi32's OpenProcessToken hold nothing to release. */
+int CloseHandle(void *handle)
+{
+    (void)handle;
+    return 1;
 }
 
 /* The session of a process is the account that owns it (the uid of /proc/<pid>), so the
