@@ -103,23 +103,33 @@ Public Class frmSupport
     End Sub
 
     Private Sub pbxHome_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.DrawString("Home", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Home", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxReport_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.DrawString("Reports", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Reports", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxOptions_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.DrawString("Options", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Options", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxSupport_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.DrawString("Support", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Support", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxHelp_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.DrawString("Help", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Help", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxSendMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxSendMessage.Click
@@ -147,10 +157,12 @@ Public Class frmSupport
     End Sub
 
     ''' <summary>
-    ''' The caption is drawn 40 pixels right and 8 pixels down from the clip rectangle's corner.
+    ''' The caption is drawn 40 pixels right and 8 pixels down from the box's corner.
     ''' </summary>
     Private Sub pbxSendMessage_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxSendMessage.Paint
-        e.Graphics.DrawString("Send Message", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fntCaption As New Font("Trebuchet MS", 10, FontStyle.Bold), brCaption As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Send Message", fntCaption, brCaption, 40, 8)
+        End Using
     End Sub
 
     Private Sub frmSupport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
