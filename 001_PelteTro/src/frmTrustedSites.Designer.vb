@@ -105,7 +105,7 @@ Partial Class frmTrustedSites
     Me.chkDisableTrusted.Size = New System.Drawing.Size(120, 19)
     Me.chkDisableTrusted.TabIndex = 25
     Me.chkDisableTrusted.Text = "Disable Trusted List"
-    Me.chkDisableTrusted.ThreeState = True
+    Me.chkDisableTrusted.ThreeState = False
     Me.chkDisableTrusted.UseCompatibleTextRendering = True
     Me.chkDisableTrusted.UseVisualStyleBackColor = False
     '
