@@ -184,7 +184,8 @@ Public Class frmTrustedSites
                 UsrSiteListID = Trim(dgvWebSites.Item(2, r).Value.ToString)
                 UsrSite = Trim(dgvWebSites.Item(1, r).Value.ToString)
             Catch ex As Exception
-                objCommon.MessageShow_Success(ex.Message)
+                UsrSiteListID = ""
+                objCommon.MessageShow_Error(ex.Message)
             Finally
                 GC.Collect()
             End Try
