@@ -144,11 +144,16 @@ Public Class PelteTroStartTests
             Using f As New frmUserCreate, boxes As New MessageBoxes
                 f.Show()
                 GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.dgvRestrictionLevel, {New DataGridViewCellEventArgs(0, 0)})
-                f.txtUserName.Text = name
                 f.txtPwd.Text = "pw1234"
                 f.txtConfirmPwd.Text = "pw1234"
+                ' a taken name is refused and the form stays open for another one
+                f.txtUserName.Text = "root"
                 Click(f.pbxOK)
-                Assert.Contains("has been created successfully", Assert.Single(boxes.Texts))
+                Assert.True(f.Visible)
+                f.txtUserName.Text = name
+                Click(f.pbxOK)
+                Assert.Contains("not available", boxes.Texts(0))
+                Assert.Contains("has been created successfully", boxes.Texts(1))
             End Using
             Assert.Equal(1L, CLng(TestDb.Scalar("SELECT UsrProfileID_FK FROM UsrAccountMaster WHERE UsrLogInName='" & name & "'")))
             For Each pair In {({"TrnWebFilterCategory WHERE UserID_FK", "MstDefaultWebFiltering"}),

@@ -145,8 +145,10 @@ Public Class frmUserCreate
                 If (bIsUserAvailable = True) Then
                     bIsUserAvailable = objCommon.CreateUser(txtUserName.Text.Trim(), txtPwd.Text.Trim(), Me.strProfileID_FK)
                     Try
+                        If (bIsUserAvailable = False) Then Exit Try
                         'Here we insert once in database.
                         bIsUserAvailable = objCommon.InsertUpdate(PrepareDataTable(), True, "")
+                        If (bIsUserAvailable = False) Then Throw New Exception("Account details could not be saved.")
 
                         ResetWebFilteringSettingsByProfile(Me.txtUserName.Text, Me.strProfileID_FK)
                         ResetWindowsAdvancedSettingsByProfile(Me.txtUserName.Text, Me.strProfileID_FK)
@@ -211,10 +213,12 @@ Public Class frmUserCreate
                     Else
                         Cursor.Current = Cursors.Default
                         objCommon.MessageShow_Error("Account could not be created due to Security Permission of Operating System!")
+                        bValidate = False
 
                     End If
                 Else
                     Cursor.Current = Cursors.Default
+                    bValidate = False
                     txtUserName.Text = ""
                     txtUserName.Focus()
                     objCommon.MessageShow_Error("This User Name is not available! Please provide another.")
@@ -406,11 +410,15 @@ Public Class frmUserCreate
     End Sub
 
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
-        e.Graphics.DrawString("Submit", New Font("Trebuchet MS", 10, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New System.Drawing.SolidBrush(System.Drawing.Color.White)
+            e.Graphics.DrawString("Submit", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxCancel.Paint
-        e.Graphics.DrawString("Cancel", New Font("Trebuchet MS", 10, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New System.Drawing.SolidBrush(System.Drawing.Color.White)
+            e.Graphics.DrawString("Cancel", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxOK_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.MouseEnter
@@ -613,6 +621,7 @@ Public Class frmUserCreate
 
         Catch ex As Exception
             objCommon.MessageShow_Error(ex.ToString())
+            Throw
         Finally
             GC.Collect()
         End Try
