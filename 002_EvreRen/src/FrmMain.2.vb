@@ -177,7 +177,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub SetUserLoginRestrictions(ByVal strUserName As String)
 
-        Dim loginTime As Process
+        Dim loginTime As Process = Nothing
         Dim attributeValue As Integer
         Dim exitCode As Integer
         Dim userLoginHoursAllowed As String
@@ -226,10 +226,10 @@ Partial Public Class FrmMain
             exitCode = loginTime.ExitCode
 
             '-- Stop the current process if started here -------------------------------------------------
-            If exitCode > 0 And Not loginTime.HasExited Then
+            If exitCode > 0 Then
 
                 attributeValue = 1
-                loginTime.Kill()
+                If Not loginTime.HasExited Then loginTime.Kill()
 
                 '-- Throw an alert on the screen about process failure 
                 MessageBox.Show("Failed to update the login hours for the user:" & strUserName & "...", strUserName & "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -251,6 +251,8 @@ Partial Public Class FrmMain
             '-- Throw the exception if occurs -------------------------------------------------------------
             Throw ex
 
+        Finally
+            If loginTime IsNot Nothing Then loginTime.Dispose()
         End Try
 
     End Sub
@@ -263,7 +265,7 @@ Partial Public Class FrmMain
 
         '-- Create new directory entry instance -------------------------------------------------------
         Dim localhost As New DirectoryEntry("WinNT://" & machineName)
-        Dim tempSubEntry As DirectoryEntry
+        Dim tempSubEntry As DirectoryEntry = Nothing
         Dim lastLogin As String = ""
         Dim ex As Exception
 
@@ -283,6 +285,8 @@ Partial Public Class FrmMain
 
                 End If
 
+                tempSubEntry.Dispose()
+
             Next
 
         Catch ex
@@ -290,6 +294,9 @@ Partial Public Class FrmMain
             '-- Throw the exception here -----------------------------------------------------------------
             Throw ex
 
+        Finally
+            If tempSubEntry IsNot Nothing Then tempSubEntry.Dispose()
+            localhost.Dispose()
         End Try
 
         '-- Finally return the last login time -------------------------------------------------------
@@ -392,7 +399,7 @@ Partial Public Class FrmMain
             ' Today is excluded.
             strweek = "SELECT distinct  format(UsedDateTime,'dd-MMM-yyyy') "
             strweek = strweek & "FROM(UsrInternetTransactionDetail) "
-            strweek = strweek & "WHERE Format(UsedDateTime,'dd-MMM-yyyy')>=Format(dateadd( 'd',-6,Now),'dd-MMM-yyyy') and Format(UsedDateTime,'dd-MMM-yyyy')<Format(Now,'dd-MMM-yyyy')  and UsrAccountID_FK='" & Replace(username, "'", "''") & "'"
+            strweek = strweek & "WHERE UsedDateTime>=dateadd( 'd',-6,Date()) and UsedDateTime<Date()  and UsrAccountID_FK='" & Replace(username, "'", "''") & "'"
             dsWeek = common.CreateDataSet(strweek)
 
             Dim strinter As String
