@@ -281,8 +281,8 @@ Partial Public Class FrmMain
             ElseIf common.gInternetAppStyleID = 2 Then
                 SQLstr = "SELECT SUM(datediff('n',LogInDate,LogOutDate)) from UsrInternetLogInMaster "
                 SQLstr = SQLstr & " WHERE UsrAccountID_FK='" & Replace(username, "'", "''") & "' and "
-                SQLstr = SQLstr & " format(LogInDate,'dd-MMM-yyyy')>='" & StartWeekdayDate & "' "
-                SQLstr = SQLstr & " and format(LogInDate,'dd-MMM-yyyy')<=format(Now,'dd-MMM-yyyy')"
+                SQLstr = SQLstr & " format(LogInDate,'yyyymmdd')>='" & Date.ParseExact(StartWeekdayDate, "dd-MMM-yyyy", Nothing).ToString("yyyyMMdd") & "' "
+                SQLstr = SQLstr & " and format(LogInDate,'yyyymmdd')<=format(Now,'yyyymmdd')"
                 DsLogInDetails = common.CreateDataSet(SQLstr)
                 If DsLogInDetails.Tables.Count > 0 Then
                     If DsLogInDetails.Tables(0).Rows.Count > 0 Then
