@@ -39,8 +39,8 @@ Partial Public Class FrmMain
             For i As Integer = 0 To splitTimeSlots.Length - 1
 
                 ' This is the near-midnight case. During the 23 and 00 hours, when this slot's end
-                ' is not the literal 23:59:59 and the next day's from value is not "0", only the
-                ' end of slot i is checked, without testing the from times.
+                ' is not the literal 23:59:59 and the next day's from value is not "0", the end of
+                ' slot i is checked, and a time before every from time also counts as expired.
                 If (Not splitTimeSlots(i).ToString.Trim.Equals("23:59:59")) And (Not nextday_computerfrom = "0") And _
                     (Now.ToString("HH:mm:ss").StartsWith("23:") Or Now.ToString("HH:mm:ss").StartsWith("00:")) Then
 
@@ -51,7 +51,7 @@ Partial Public Class FrmMain
                     lngMin = DateDiff(DateInterval.Second, Now, Convert.ToDateTime(getFormatTimeComp(Val(splitTimeSlots(i)))))
                     lngMin = lngMin / 60
 
-                    If Now >= (Convert.ToDateTime(getFormatTimeComp(Val(splitTimeSlots(i))))) Then
+                    If Now >= (Convert.ToDateTime(getFormatTimeComp(Val(splitTimeSlots(i))))) Or BeforeAllFromTimes(splitFromTime) Then
                         'timer expired
                         ValidateLogOutTime = True
                         Exit Function
@@ -144,6 +144,13 @@ Partial Public Class FrmMain
         ElseIf dval = 1 Then
             getFormatTimeComp = "00:00:00"
         End If
+    End Function
+
+    Private Function BeforeAllFromTimes(ByVal splitFromTime() As String) As Boolean
+        For Each strFrom As String In splitFromTime
+            If Now >= Convert.ToDateTime(getFormatTimeComp(Val(strFrom))) Then Return False
+        Next
+        Return True
     End Function
 
     Private Function GetTime(ByVal intColumnNo As Integer) As String
@@ -306,10 +313,10 @@ Partial Public Class FrmMain
                 ds = common.CreateDataSet(strSQL)
                 ' Daily usage in hours as a fraction, so 90 minutes gives 1.5. With a 2 hour limit
                 ' the logoff starts once the summed minutes reach 120.
-                totalUsage = CInt(Val(CStr(ds.Tables(0).Rows(0)(0)) & "")) / 60
+                totalUsage = CInt(Val(ds.Tables(0).Rows(0)(0) & "")) / 60
                 ' Minutes left of the daily allowance. A 2 hour limit with 105 minutes used gives
                 ' 15, and the warning fires once this is at or below the initial warning time.
-                remMinutes = (CInt(Common.gProfileComputerHours) * 60) - CInt(Val(CStr(ds.Tables(0).Rows(0)(0)) & ""))
+                remMinutes = (CInt(Common.gProfileComputerHours) * 60) - CInt(Val(ds.Tables(0).Rows(0)(0) & ""))
 
                 If totalUsage >= CInt(Common.gProfileComputerHours) Then
                     ShowNotifyIcon("Computer Restrictions", "You have 0 min(s) of your daily alloted time remaining before you will be logged off." & Chr(13) & "Click on the Icon to exit.")
@@ -352,10 +359,10 @@ Partial Public Class FrmMain
                 'weekly basis
                 strSQL = "SELECT  sum(datediff('n',LogInDate,LogOutDate)) from UsrLogInMaster "
                 strSQL = strSQL & "where UsrAccountID_FK='" & Replace(username, "'", "''") & "' and "
-                ' StartWeekdayDate must be in the same dd-MMM-yyyy text form, because both sides
-                ' of this comparison are formatted strings.
-                strSQL = strSQL & "format(LogInDate,'dd-MMM-yyyy')>='" & StartWeekdayDate & "' "
-                strSQL = strSQL & "and format(LogInDate,'dd-MMM-yyyy')<=format(Now,'dd-MMM-yyyy')"
+                ' StartWeekdayDate must be in the dd-MMM-yyyy text form; both sides compare as
+                ' yyyymmdd text, which sorts as the dates do.
+                strSQL = strSQL & "format(LogInDate,'yyyymmdd')>='" & Date.ParseExact(StartWeekdayDate, "dd-MMM-yyyy", Nothing).ToString("yyyyMMdd") & "' "
+                strSQL = strSQL & "and format(LogInDate,'yyyymmdd')<=format(Now,'yyyymmdd')"
                 ds = common.CreateDataSet(strSQL)
                 ' Integer division gives whole hours, so 179 minutes gives 2. Because the limit is
                 ' a whole number of hours, the test below still trips exactly when the sum reaches
