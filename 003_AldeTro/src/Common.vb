@@ -148,17 +148,24 @@ Public Class Common
         Dim iResult As Integer
         Setconnection()
         ' Each statement runs in its own transaction and is committed at once, so separate calls
-        ' cannot be rolled back together. If ExecuteNonQuery throws, nothing is committed and the
-        ' connection stays open until the next Setconnection.
+        ' cannot be rolled back together. If ExecuteNonQuery throws, the transaction is rolled
+        ' back and the connection is closed.
         Dim dmlTransaction As OleDbTransaction = conn.BeginTransaction()
         cmd = createCommand(dmlquery)
 
 
         cmd.Transaction = dmlTransaction
 
-        iResult = cmd.ExecuteNonQuery()
-        dmlTransaction.Commit()
-        CloseConnection()
+        Try
+            iResult = cmd.ExecuteNonQuery()
+            dmlTransaction.Commit()
+        Catch
+            dmlTransaction.Rollback()
+            Throw
+        Finally
+            dmlTransaction.Dispose()
+            CloseConnection()
+        End Try
         Return iResult
     End Function
 
@@ -313,7 +320,7 @@ Public Class Common
                         If CStr(dt.Rows(i1).Item(i2)) = "True" Or CStr(dt.Rows(i1).Item(i2)) = "False" Then
                             strTemp2 = strTemp2 & ", " & dt.Rows(i1).Item(i2)
                         ElseIf dt.Columns(i2).ColumnName.Contains("Date") Then
-                            strTemp2 = strTemp2 & ", #" & dt.Rows(i1).Item(i2) & "#"
+                            strTemp2 = strTemp2 & ", #" & AccessDateText(dt.Rows(i1).Item(i2)) & "#"
                         Else
                             strTemp2 = strTemp2 & ", '" & CStr(dt.Rows(i1).Item(i2)).Replace("'", "''") & "'"
                         End If
@@ -322,7 +329,7 @@ Public Class Common
                         If CStr(dt.Rows(i1).Item(i2)) = "True" Or CStr(dt.Rows(i1).Item(i2)) = "False" Then
                             strTemp2 = dt.Rows(i1).Item(i2)
                         ElseIf dt.Columns(i2).ColumnName.Contains("Date") Then
-                            strTemp2 = "#" & dt.Rows(i1).Item(i2) & "#"
+                            strTemp2 = "#" & AccessDateText(dt.Rows(i1).Item(i2)) & "#"
                         Else
                             strTemp2 = "'" & CStr(dt.Rows(i1).Item(i2)).Replace("'", "''") & "'"
                         End If
@@ -350,6 +357,13 @@ Public Class Common
             GC.Collect()
         End Try
         Return bResult
+    End Function
+
+    Private Shared Function AccessDateText(ByVal value As Object) As String
+        If TypeOf value Is Date Then
+            Return CDate(value).ToString("MM\/dd\/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        End If
+        Return CStr(value)
     End Function
     Public Function DeleteUser() As Boolean
         Dim bResult As Boolean = False
