@@ -13,10 +13,14 @@ Public Class frmValidatePWD
     End Sub
 
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
-        e.Graphics.DrawString("Continue", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Continue", fnt, br, 40, 8)
+        End Using
     End Sub
     Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxCancel.Paint
-        e.Graphics.DrawString("Cancel", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Cancel", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxOK_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.MouseEnter
@@ -76,6 +80,7 @@ Public Class frmValidatePWD
             End If
         Catch ex As Exception
             Common.ErrorLog("", Environment.MachineName, Me.Name, "pbxOK_Click", ex.Message)
+            objCommon.MessageShow_Error("Unable to verify the Admin Password. Please try again.")
         Finally
             GC.Collect()
             Cursor = Cursors.Default
