@@ -41,6 +41,7 @@ Public Class Ping
         ' Waits at most 30 ms; returns the reply count, 0 on timeout or failure.
         Dim Replies As Integer = IcmpSendEcho(IcmpFile, NumericIP, RequestData, RequestData.Length, Options, IcmpReply, Marshal.SizeOf(IcmpReply), 30)
         IcmpCloseHandle(IcmpFile)
+        If Replies > 0 AndAlso IcmpReply.Status <> 0 Then Return 0
         Return Replies
     End Function
 End Class
