@@ -126,6 +126,8 @@ Public Class ReportsTests
                 f.Show()
                 Pick(Ctl(Of ComboBox)(f, "cmbUsers"), "kid")
                 Pick(Ctl(Of ComboBox)(f, "cmbType"), x.Item1(0))
+                Ctl(Of DateTimePicker)(f, "dtpFrom").Value = #12/1/2026#
+                Ctl(Of DateTimePicker)(f, "dtpTo").Value = #12/2/2026#
                 Ctl(Of Button)(f, "btnOK").PerformClick()
                 Dim html = IO.File.ReadAllText(Report(x.Item1(1)))
                 For Each s In x.Item2
@@ -133,6 +135,15 @@ Public Class ReportsTests
                 Next
                 Assert.DoesNotContain("other.example", html)
             Next
+            ' a period of 2 December alone leaves out the rows of 1 December
+            Dim one As New PelteTro.frmCreateReport()
+            one.Show()
+            Pick(Ctl(Of ComboBox)(one, "cmbUsers"), "kid")
+            Pick(Ctl(Of ComboBox)(one, "cmbType"), "Computer")
+            Ctl(Of DateTimePicker)(one, "dtpFrom").Value = #12/2/2026#
+            Ctl(Of DateTimePicker)(one, "dtpTo").Value = #12/2/2026#
+            Ctl(Of Button)(one, "btnOK").PerformClick()
+            Assert.DoesNotContain("01/12/2026", IO.File.ReadAllText(Report("C")))
         End Using
     End Sub
 End Class

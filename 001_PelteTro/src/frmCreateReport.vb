@@ -136,30 +136,31 @@ Public Class frmCreateReport
             ' UsrAccountID_FK. Single quotes are doubled so the name stays inside the SQL literal,
             ' for example a'b becomes a''b.
             Dim sUser As String = cmbUsers.GetItemText(cmbUsers.SelectedItem).Replace("'", "''")
+            Dim sFrom As String = dtpFrom.Value.ToString("MM\/dd\/yyyy"), sTo As String = dtpTo.Value.ToString("MM\/dd\/yyyy")
             If cmbType.GetItemText(cmbType.SelectedItem).Contains("Computer") Then
                 dt = New DataTable("UsrLogInMaster")
                 ' Subtracting two dates gives a fraction of a day, which is then shown as a time
                 ' of day. For example, sessions of 0.05 and 0.0125 days sum to 0.0625 days, shown
                 ' as 01:30:00.
-                sSummarySQL = "Select format(LogInDate,'dd/mm/yyyy') as UsedDate, format(sum(LogOutDate-LogInDate),'hh:mm:ss') as UsedTime From UsrLogInMaster "
+                sSummarySQL = "Select format(LogInDate,'dd/mm/yyyy') as UsedDate, format(sum(LogOutDate-LogInDate),'hh:mm:ss') as UsedTime From UsrLogInMaster Where 1=1" & frmReports.PeriodSQL("LogInDate", sFrom, sTo) & " "
                 ' The user filter sits in HAVING, which works because UsrAccountID_FK is one of
                 ' the group-by columns. The date is grouped as formatted text, so the result has
                 ' one row per calendar day.
                 sSummarySQL = sSummarySQL & "group by UsrAccountID_FK,format(LogInDate,'dd/mm/yyyy') having(UsrAccountID_FK) = '" + sUser + "'"
-                sSQL = "Select FORMAT(LogInDate,'dd/mm/yyyy') as LogInDate,FORMAT(LogInDate,'HH:mm:ss') as FromTime,FORMAT(LogOutDate,'HH:mm:ss') as ToTime From UsrLogInMaster Where UsrAccountID_FK = '" + sUser + "'"
+                sSQL = "Select FORMAT(LogInDate,'dd/mm/yyyy') as LogInDate,FORMAT(LogInDate,'HH:mm:ss') as FromTime,FORMAT(LogOutDate,'HH:mm:ss') as ToTime From UsrLogInMaster Where UsrAccountID_FK = '" + sUser + "'" & frmReports.PeriodSQL("LogInDate", sFrom, sTo)
             ElseIf cmbType.GetItemText(cmbType.SelectedItem).Contains("Website") Then
                 dt = New DataTable("UsrInternetTransactionDetail")
-                sSummarySQL = "Select SiteName, count(SiteName) as NoOfVisits From UsrInternetTransactionDetail "
+                sSummarySQL = "Select SiteName, count(SiteName) as NoOfVisits From UsrInternetTransactionDetail Where 1=1" & frmReports.PeriodSQL("UsedDateTime", sFrom, sTo) & " "
                 sSummarySQL = sSummarySQL & "group by UsrAccountID_FK,SiteName having(UsrAccountID_FK) = '" + sUser + "'"
                 ' DISTINCT merges visits with the same site, date and second into one row, while
                 ' the summary's count(SiteName) counts every row. For example, three records at
                 ' 10:15:02 for one site give NoOfVisits 3 but only one detail row.
-                sSQL = "Select distinct SiteName,FORMAT(UsedDateTime,'dd/mm/yyyy') as VisitedDate,FORMAT(UsedDateTime,'HH:mm:ss') as VisitedTime From UsrInternetTransactionDetail Where UsrAccountID_FK = '" + sUser + "'"
+                sSQL = "Select distinct SiteName,FORMAT(UsedDateTime,'dd/mm/yyyy') as VisitedDate,FORMAT(UsedDateTime,'HH:mm:ss') as VisitedTime From UsrInternetTransactionDetail Where UsrAccountID_FK = '" + sUser + "'" & frmReports.PeriodSQL("UsedDateTime", sFrom, sTo)
             ElseIf cmbType.GetItemText(cmbType.SelectedItem).Contains("Program") Then
                 dt = New DataTable("UsrProgramTransactionDetail")
-                sSummarySQL = "Select ProgramName, Format(sum(EndDateTime-StartDateTime),'hh:mm:ss') as TotalTime From UsrProgramTransactionDetail "
+                sSummarySQL = "Select ProgramName, Format(Int(sum(EndDateTime-StartDateTime)*24),'00') & Format(sum(EndDateTime-StartDateTime),':nn:ss') as TotalTime From UsrProgramTransactionDetail Where 1=1" & frmReports.PeriodSQL("StartDateTime", sFrom, sTo) & " "
                 sSummarySQL = sSummarySQL & "group by UsrAccountID_FK,ProgramName having(UsrAccountID_FK) = '" + sUser + "'"
-                sSQL = "Select FORMAT(UsageDate,'dd/mm/yyyy') as UsedDate, FORMAT(StartDateTime,'HH:mm:ss') as FromTime, FORMAT(EndDateTime,'HH:mm:ss') as ToTime, ProgramName From UsrProgramTransactionDetail Where UsrAccountID_FK = '" + sUser + "'"
+                sSQL = "Select FORMAT(UsageDate,'dd/mm/yyyy') as UsedDate, FORMAT(StartDateTime,'HH:mm:ss') as FromTime, FORMAT(EndDateTime,'HH:mm:ss') as ToTime, ProgramName From UsrProgramTransactionDetail Where UsrAccountID_FK = '" + sUser + "'" & frmReports.PeriodSQL("StartDateTime", sFrom, sTo)
             End If
             ' The summary query runs first. If it returns no rows, the method returns "" before
             ' building any HTML, and btnOK shows its no-records message instead of writing a page.
