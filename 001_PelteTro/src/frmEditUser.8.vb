@@ -13,13 +13,15 @@ Partial Public Class frmEditUser
 
 #Region "Paint Events Module"
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
-        e.Graphics.DrawString("Submit", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-        New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Submit", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxCancel.Paint
-        e.Graphics.DrawString("Cancel", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-        New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Cancel", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub BtnAddPassword_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -29,8 +31,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub BtnAddPassword_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.DrawString("Add Password", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-        New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Add Password", fnt, br, 36, 8)
+        End Using
     End Sub
 
     Private Sub BtnRemoveSelected_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -40,8 +43,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub BtnRemoveSelected_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.DrawString("Remove Select", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-        New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Remove Select", fnt, br, 36, 8)
+        End Using
     End Sub
 
     Private Sub pbxOK_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.MouseEnter
@@ -282,8 +286,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub pbxComputerAllowAll_Paint(sender As Object, e As PaintEventArgs) Handles pbxComputerAllowAll.Paint
-        e.Graphics.DrawString("Allow", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-      New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Allow", fnt, br, 36, 8)
+        End Using
     End Sub
 
     Private Sub pbxComputerRestrict_Click(sender As Object, e As EventArgs) Handles pbxComputerRestrict.Click
@@ -299,8 +304,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub pbxComputerRestrict_Paint(sender As Object, e As PaintEventArgs) Handles pbxComputerRestrict.Paint
-        e.Graphics.DrawString("Restrict", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-      New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Restrict", fnt, br, 36, 8)
+        End Using
     End Sub
 
     Private Sub pbxComputerReset_Click(sender As Object, e As EventArgs) Handles pbxComputerReset.Click
@@ -318,8 +324,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub pbxComputerReset_Paint(sender As Object, e As PaintEventArgs) Handles pbxComputerReset.Paint
-        e.Graphics.DrawString("Reset", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-        New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Reset", fnt, br, 36, 8)
+        End Using
     End Sub
 
     Private Sub c1flexClassicRestrictionInternetUsage_CellButtonClick(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles c1flexClassicRestrictionInternetUsage.CellButtonClick
@@ -342,8 +349,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub pbxInternetAllowAll_Paint(sender As Object, e As PaintEventArgs) Handles pbxInternetAllowAll.Paint
-        e.Graphics.DrawString("Allow", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-       New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Allow", fnt, br, 36, 8)
+        End Using
     End Sub
 
     Private Sub pbxInternetRestrict_Click(sender As Object, e As EventArgs) Handles pbxInternetRestrict.Click
@@ -360,8 +368,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub pbxInternetRestrict_Paint(sender As Object, e As PaintEventArgs) Handles pbxInternetRestrict.Paint
-        e.Graphics.DrawString("Restrict", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-       New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Restrict", fnt, br, 36, 8)
+        End Using
     End Sub
     Private Sub pbxInternetReset_Click(sender As Object, e As EventArgs) Handles pbxInternetReset.Click
         AdjustRestrictionButtons(False, False, False, "Internet")
@@ -376,8 +385,9 @@ Partial Public Class frmEditUser
     End Sub
 
     Private Sub pbxInternetReset_Paint(sender As Object, e As PaintEventArgs) Handles pbxInternetReset.Paint
-        e.Graphics.DrawString("Reset", New Font("Trebuchet MS", 10, FontStyle.Bold), _
-        New SolidBrush(Color.White), e.ClipRectangle.X + 36, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Reset", fnt, br, 36, 8)
+        End Using
     End Sub
 
 

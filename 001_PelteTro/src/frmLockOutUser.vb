@@ -181,10 +181,14 @@ Public Class frmLockOutUser
 #Region "Control Events"
     'Button Effects
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
-        e.Graphics.DrawString("Submit", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Submit", fnt, br, 40, 8)
+        End Using
     End Sub
     Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxCancel.Paint
-        e.Graphics.DrawString("Cancel", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Cancel", fnt, br, 40, 8)
+        End Using
     End Sub
     Private Sub pbxOK_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.MouseEnter
         pbxOK.Image = My.Resources.options_h

@@ -60,7 +60,9 @@ Public Class frmOptions
     End Sub
 
     Private Sub pbxSave_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxSave.Paint
-        e.Graphics.DrawString("Save", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Save", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxSave_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxSave.MouseEnter

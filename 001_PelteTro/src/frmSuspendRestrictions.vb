@@ -107,18 +107,16 @@ Public Class frmSuspendRestrictions
     Private Sub pbxOK_Paint(ByVal sender As Object, _
         ByVal e As System.Windows.Forms.PaintEventArgs) _
     Handles pbxOK.Paint
-        e.Graphics.DrawString("Submit", _
-            New Font("Trebuchet MS", 10, FontStyle.Bold), _
-            New SolidBrush(Color.White), _
-            e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Submit", fnt, br, 40, 8)
+        End Using
     End Sub
     Private Sub pbxCancel_Paint(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.PaintEventArgs) _
 Handles pbxCancel.Paint
-        e.Graphics.DrawString("Cancel", _
-            New Font("Trebuchet MS", 10, FontStyle.Bold), _
-            New SolidBrush(Color.White), _
-            e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Cancel", fnt, br, 40, 8)
+        End Using
     End Sub
     Private Sub pbxOK_MouseEnter(ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles pbxOK.MouseEnter

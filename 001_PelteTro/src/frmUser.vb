@@ -159,7 +159,9 @@ Public Class frmUser
     ' The three buttons are painted alike: the caption in Tag over the image, and the image of the
     ' same name with "_h" while the pointer is over it (pbxAddUser: adduser / adduser_h).
     Private Sub pbxUser_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxAddUser.Paint, pbxEditUser.Paint, pbxRemoveUser.Paint
-        e.Graphics.DrawString(CType(sender, PictureBox).Tag, New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString(CType(sender, PictureBox).Tag, fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxUser_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxAddUser.MouseEnter, pbxEditUser.MouseEnter, pbxRemoveUser.MouseEnter

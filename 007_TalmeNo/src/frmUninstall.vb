@@ -710,7 +710,9 @@ Public Class frmUninstall
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
         Dim nGraphic As Graphics
         nGraphic = e.Graphics
-        nGraphic.DrawString("Finish", New Font("Trebuchet MS", 10, FontStyle.Bold), New SolidBrush(Color.White), e.ClipRectangle.X + 40, e.ClipRectangle.Y + 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            nGraphic.DrawString("Finish", fnt, br, 40, 8)
+        End Using
     End Sub
 
     Private Sub pbxOK_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxOK.MouseLeave
