@@ -476,6 +476,7 @@ Partial Public Class frmEditUser
         TP2.Privileges.attributes = 2
         TP2.Privileges.luid = TP4
         status = AdjustTokenPrivileges(MyToken, 0, TP2, TP2.Size, TokenPrivilegesBefore, Tempo)
+        CloseHandle(MyToken)
         bRegistryHive = True
         If status = 0 Then Throw New Win32Exception()
         '***************************************************************

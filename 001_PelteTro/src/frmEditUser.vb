@@ -245,6 +245,10 @@ Partial Public Class frmEditUser
     Private Shared Function GetCurrentProcess() As IntPtr
     End Function
 
+    <DllImport("kernel32")> _
+    Private Shared Function CloseHandle(ByVal hObject As IntPtr) As Integer
+    End Function
+
     ''' <summary>
     ''' Returns nonzero on success. TokenHandle receives a real kernel handle to the process token.
     ''' The ProcessHandle passed in may be the pseudo-handle from GetCurrentProcess.

@@ -93,6 +93,10 @@ Imports System.Security.Cryptography.X509Certificates
     Private Shared Function GetCurrentProcess() As IntPtr
     End Function
 
+    <DllImport("kernel32")> _
+    Private Shared Function CloseHandle(ByVal hObject As IntPtr) As Integer
+    End Function
+
     <DllImport("advapi32", EntryPoint:="OpenProcessToken", SetLastError:=True)> _
     Private Shared Function OpenProcessToken(ProcessHandle As IntPtr, DesiredAccess As UInt32, ByRef TokenHandle As IntPtr) As Integer
     End Function
@@ -314,6 +318,7 @@ Imports System.Security.Cryptography.X509Certificates
         TP2.Privileges.luid = luidBackup
 
         ret = AdjustTokenPrivileges(MyToken, 0, TP2, TP2.Size, tp1Old, returnLength)
+        CloseHandle(MyToken)
         'Load Hive
         bRegistryHive = True
         If ret = 0 Then

@@ -94,6 +94,7 @@ Public Class frmUninstall
         TP2.Privileges.attributes = SE_PRIVILEGE_ENABLED
         TP2.Privileges.luid = luid2
         lReturn = AdjustTokenPrivileges(MyToken, 0, TP2, TP2.Size, tp, nNeeded)
+        CloseHandle(MyToken)
         bRegistryHive = True
         If lReturn = 0 Then
             Throw New Win32Exception
@@ -771,6 +772,10 @@ Public Class frmUninstall
     ' -- API Calls --
     <DllImport("kernel32")> _
     Private Shared Function GetCurrentProcess() As IntPtr
+    End Function
+
+    <DllImport("kernel32")> _
+    Private Shared Function CloseHandle(ByVal hObject As IntPtr) As Integer
     End Function
 
     <DllImport("advapi32", SetLastError:=True)> _
