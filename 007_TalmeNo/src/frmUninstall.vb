@@ -570,9 +570,9 @@ Public Class frmUninstall
             batchProcess.WaitForExit()
             Dim iExitCode As Integer = batchProcess.ExitCode
 
-            If iExitCode > 0 And Not batchProcess.HasExited Then
+            If iExitCode > 0 Then
                 intFileExist = 1
-                batchProcess.Kill()
+                If Not batchProcess.HasExited Then batchProcess.Kill()
                 MessageBox.Show("Failed to update the login hours for the user:" & strUserName & "...", strUserName & "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 intFileExist = 0
