@@ -236,10 +236,24 @@ Partial Public Class Common
         bs = conn.BeginTransaction()
         cmd = createCommand(dmlquery)
         cmd.Transaction = bs
-        result = cmd.ExecuteNonQuery()
-        bs.Commit()
-        CloseConnection()
+        Try
+            result = cmd.ExecuteNonQuery()
+            bs.Commit()
+        Catch
+            bs.Rollback()
+            Throw
+        Finally
+            bs.Dispose()
+            CloseConnection()
+        End Try
         Return result
+    End Function
+
+    Private Shared Function AccessDateText(ByVal value As Object) As String
+        If TypeOf value Is Date Then
+            Return CDate(value).ToString("MM\/dd\/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        End If
+        Return CStr(value)
     End Function
 
     Sub WriteToRegistry()
@@ -534,7 +548,7 @@ Partial Public Class Common
                         If CType(dt.Rows(i).Item(j), String) = "True" Or CType(dt.Rows(i).Item(j), String) = "False" Then
                             ColVal = ColVal & ", " & dt.Rows(i).Item(j)
                         ElseIf dt.Columns(j).ColumnName.Contains("Date") Then
-                            ColVal = ColVal & ", #" & dt.Rows(i).Item(j) & "#"
+                            ColVal = ColVal & ", #" & AccessDateText(dt.Rows(i).Item(j)) & "#"
                         Else
                             ColVal += ", " & "'" & CType(dt.Rows(i).Item(j), String).Replace("'", "''") & "'"
                         End If
@@ -544,7 +558,7 @@ Partial Public Class Common
                         If CType(dt.Rows(i).Item(j), String) = "True" Or CType(dt.Rows(i).Item(j), String) = "False" Then
                             ColVal = dt.Rows(i).Item(j)
                         ElseIf dt.Columns(j).ColumnName.Contains("Date") Then
-                            ColVal = "#" & dt.Rows(i).Item(j) & "#"
+                            ColVal = "#" & AccessDateText(dt.Rows(i).Item(j)) & "#"
                         Else
                             ColVal = "'" & CType(dt.Rows(i).Item(j), String).Replace("'", "''") & "'"
                         End If
