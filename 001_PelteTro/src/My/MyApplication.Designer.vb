@@ -5,12 +5,12 @@ Option Explicit On
 Namespace My
     
     Partial Friend Class MyApplication
-        Private commmon As Common
+        Private objCommon As Common
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Public Sub New()
             MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
-            Me.commmon = New Common
+            Me.objCommon = New Common
 
             Me.IsSingleInstance = True
             Me.EnableVisualStyles = True
@@ -25,26 +25,26 @@ Namespace My
 
        
         Private Sub MyApplication_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shutdown
-            commmon.CloseConnection()
+            objCommon.CloseConnection()
         End Sub
 
         Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
             If Not Environment.UserName.ToString.ToUpper = "SYSTEM" Then
-                If Not commmon.CheckUser(Environment.UserName.ToString, "Administrators") Then
-                    commmon.MessageShow_Success(Environment.UserName.ToString & " is not a Child Safe Parental Control Administrator. Only accounts setup as administrators in Child Safe Parental Controls are permitted to run the Child Safe Parental Controls program. Login to this computer with an account that has Child Safe Parental Controls administrator privileges and try again.")
+                If Not objCommon.CheckUser(Environment.UserName.ToString, "Administrators") Then
+                    objCommon.MessageShow_Success(Environment.UserName.ToString & " is not a Child Safe Parental Control Administrator. Only accounts setup as administrators in Child Safe Parental Controls are permitted to run the Child Safe Parental Controls program. Login to this computer with an account that has Child Safe Parental Controls administrator privileges and try again.")
                     End
                 End If
             End If
 
             Try
-                commmon.Setconnection()
+                objCommon.Setconnection()
             Catch ex As Exception
                 End
             Finally
                 GC.Collect()
             End Try
 
-            commmon.WriteToRegistry()
+            objCommon.WriteToRegistry()
 
             My.Forms.frmOptions.GetWarningSettings(True)
         End Sub
