@@ -448,7 +448,7 @@ Partial Public Class frmEditUser
         hProcess = GetCurrentProcess()
 
         'get the process token (adjust privileges and query)
-        status = OpenProcessToken(hProcess, 40, MyToken)
+        status = OpenProcessToken(hProcess, TOKEN_ADJUST_PRIVLEGES Or TOKEN_QUERY, MyToken)
         If status = 0 Then Throw New Win32Exception()
         '******************************************************************
         'get the LUID value for the "Restore files and directories" privilege
@@ -462,8 +462,7 @@ Partial Public Class frmEditUser
         '******************************************************************
         'enable the "Restore files and directories" privilege
         TP1.PrivilegeCount = 1
-        ' 2 is SE_PRIVILEGE_ENABLED.
-        TP1.Privileges.attributes = 2
+        TP1.Privileges.attributes = SE_PRIVILEGE_ENABLED
         TP1.Privileges.luid = TP3
         Tempo = 0
         ' RegLoadKey and RegUnLoadKey need both the restore and backup privileges enabled in this
@@ -473,7 +472,7 @@ Partial Public Class frmEditUser
         '*****************************************************************
         'enable the "Backup files and directories" privilege
         TP2.PrivilegeCount = 1
-        TP2.Privileges.attributes = 2
+        TP2.Privileges.attributes = SE_PRIVILEGE_ENABLED
         TP2.Privileges.luid = TP4
         status = AdjustTokenPrivileges(MyToken, 0, TP2, TP2.Size, TokenPrivilegesBefore, Tempo)
         CloseHandle(MyToken)
