@@ -16,11 +16,11 @@ Public Class frmCreateAdminPassword
     '---------------------------------- Paint Custom Image -------------------------------------
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
 
-        Using fntOK As New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), brOK As New System.Drawing.SolidBrush(Color.White)
+        Using fnt As New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), br As New System.Drawing.SolidBrush(Color.White)
         With e
             .Graphics.DrawString("Continue", _
-                           fntOK, _
-                           brOK, _
+                           fnt, _
+                           br, _
                            40, 8)
         End With
         End Using
@@ -28,11 +28,11 @@ Public Class frmCreateAdminPassword
     End Sub
     '!!!! paint on the cancel button
     Private Sub pbxCancel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        Using fntCancel As New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), brCancel As New System.Drawing.SolidBrush(Color.White)
+        Using fnt As New System.Drawing.Font("Trebuchet MS", 10, FontStyle.Bold), br As New System.Drawing.SolidBrush(Color.White)
         With e
             .Graphics.DrawString("Cancel", _
-                           fntCancel, _
-                           brCancel, _
+                           fnt, _
+                           br, _
                            40, 8)
         End With
         End Using

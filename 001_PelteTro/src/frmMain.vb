@@ -88,32 +88,32 @@ Public Class frmMain
     Private Sub pbxHome_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxHome.Paint
         ' The label is drawn on top of the image at every paint, so swapping the image on hover
         ' keeps the text. The text starts at (40, 8) of the box.
-        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
-            e.Graphics.DrawString("Home", labelFont, labelBrush, 40, 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Home", fnt, br, 40, 8)
         End Using
     End Sub
 
     Private Sub pbxReport_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxReport.Paint
-        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
-            e.Graphics.DrawString("Reports", labelFont, labelBrush, 40, 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Reports", fnt, br, 40, 8)
         End Using
     End Sub
 
     Private Sub pbxOptions_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOptions.Paint
-        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
-            e.Graphics.DrawString("Options", labelFont, labelBrush, 40, 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Options", fnt, br, 40, 8)
         End Using
     End Sub
 
     Private Sub pbxSupport_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxSupport.Paint
-        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
-            e.Graphics.DrawString("Support", labelFont, labelBrush, 40, 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Support", fnt, br, 40, 8)
         End Using
     End Sub
 
     Private Sub pbxHelp_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxHelp.Paint
-        Using labelFont As New Font("Trebuchet MS", 10, FontStyle.Bold), labelBrush As New SolidBrush(Color.White)
-            e.Graphics.DrawString("Help", labelFont, labelBrush, 40, 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Help", fnt, br, 40, 8)
         End Using
     End Sub
 

@@ -160,8 +160,8 @@ Public Class frmSupport
     ''' The caption is drawn 40 pixels right and 8 pixels down from the box's corner.
     ''' </summary>
     Private Sub pbxSendMessage_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxSendMessage.Paint
-        Using fntCaption As New Font("Trebuchet MS", 10, FontStyle.Bold), brCaption As New SolidBrush(Color.White)
-            e.Graphics.DrawString("Send Message", fntCaption, brCaption, 40, 8)
+        Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
+            e.Graphics.DrawString("Send Message", fnt, br, 40, 8)
         End Using
     End Sub
 
