@@ -709,10 +709,8 @@ Public Class frmUninstall
     ''' The button image carries no caption, so Finish is drawn on it at offset 40,8.
     ''' </summary>
     Private Sub pbxOK_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbxOK.Paint
-        Dim nGraphic As Graphics
-        nGraphic = e.Graphics
         Using fnt As New Font("Trebuchet MS", 10, FontStyle.Bold), br As New SolidBrush(Color.White)
-            nGraphic.DrawString("Finish", fnt, br, 40, 8)
+            e.Graphics.DrawString("Finish", fnt, br, 40, 8)
         End Using
     End Sub
 
