@@ -1,5 +1,5 @@
 ' Stand-in for the Shell32 COM interop (the Windows shell's folders and verbs), as far as EvreRen's
-' FrmMain.3.vb uses it: the Control Panel holds "Network Connections", whose items are this machine's
+' FrmMain.InternetBlocking.vb uses it: the Control Panel holds "Network Connections", whose items are this machine's
 ' network interfaces with the verb Windows offers for each ("Disa&ble" when it is up, "En&able" when
 ' it is down). Invoking a verb only records the request on the trace; the network is left as it is.
 Imports System.Net.NetworkInformation

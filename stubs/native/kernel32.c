@@ -1,6 +1,6 @@
 /* Stand-in for Windows' kernel32 (built as libkernel32.so): GetCurrentProcess and CloseHandle, as
    declared in 001 frmEditUser.vb/frmRestrictedSites.vb, 005 Installer1.vb and 007 frmUninstall.vb, and
-   ProcessIdToSessionId, as declared in 002 FrmMain.7.vb. */
+   ProcessIdToSessionId, as declared in 002 FrmMain.UsageLog.vb. */
 #include <stdio.h>
 #include <sys/stat.h>
 

@@ -75,7 +75,7 @@ INSERT INTO MstServerList (ServerURL, SQLDataSource, SQLUserID, SQLPassword, SQL
   VALUES ('127.0.0.1', '127.0.0.1', '', '', 'PCS', -1);
 
 -- Profiles: computer hours / internet hours a day and the allowed hours, as a change to the profile
--- writes them (ResetComputerUsage, 001_PelteTro/src/frmEditUser.7.vb)
+-- writes them (ResetComputerUsage, 001_PelteTro/src/frmEditUser.LoadAndSubmit.vb)
 INSERT INTO MstPredefinedProfile VALUES (1, 'Child', 'Ages 5 to 8: 2 computer hours from 7:00 to 18:00, 2 internet hours', 2, 2, 1, 1);
 INSERT INTO MstPredefinedProfile VALUES (2, 'Young', 'Ages 9 to 12: 4 computer hours from 7:00 to 20:00, 4 internet hours', 4, 4, 1, 1);
 INSERT INTO MstPredefinedProfile VALUES (3, 'Adolescent', 'Ages 13 to 15: 6 computer hours from 7:00 to 22:00, 6 internet hours', 6, 6, 1, 1);
