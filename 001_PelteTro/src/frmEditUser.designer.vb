@@ -2525,7 +2525,7 @@ Partial Class frmEditUser
         Me.ChkDisableBrowsing.Size = New System.Drawing.Size(314, 19)
         Me.ChkDisableBrowsing.TabIndex = 19
         Me.ChkDisableBrowsing.Text = "Disable Web browsing through Windows Explorer(XP Only)"
-        Me.ChkDisableBrowsing.ThreeState = True
+        Me.ChkDisableBrowsing.ThreeState = False
         Me.ChkDisableBrowsing.UseCompatibleTextRendering = True
         Me.ChkDisableBrowsing.UseVisualStyleBackColor = False
         Me.ChkDisableBrowsing.Visible = False
@@ -2540,7 +2540,7 @@ Partial Class frmEditUser
         Me.ChkPreventReplacing.Size = New System.Drawing.Size(408, 19)
         Me.ChkPreventReplacing.TabIndex = 18
         Me.ChkPreventReplacing.Text = "Prevent Alex from replacing programs in an attempt to bypass restriction"
-        Me.ChkPreventReplacing.ThreeState = True
+        Me.ChkPreventReplacing.ThreeState = False
         Me.ChkPreventReplacing.UseCompatibleTextRendering = True
         Me.ChkPreventReplacing.UseVisualStyleBackColor = False
         Me.ChkPreventReplacing.Visible = False

@@ -120,7 +120,7 @@ Partial Class frmRestrictedSites
         Me.chkDisableRestricted.Size = New System.Drawing.Size(138, 19)
         Me.chkDisableRestricted.TabIndex = 3
         Me.chkDisableRestricted.Text = "Disable Restricted Lists"
-        Me.chkDisableRestricted.ThreeState = True
+        Me.chkDisableRestricted.ThreeState = False
         Me.chkDisableRestricted.UseCompatibleTextRendering = True
         Me.chkDisableRestricted.UseVisualStyleBackColor = False
         '

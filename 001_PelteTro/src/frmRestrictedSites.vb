@@ -287,8 +287,6 @@ Public Class frmRestrictedSites
             Dim strPath As String
             Dim disableRestriction = "No"
 
-            ' The checkbox is three-state, and Checked is True for both the Checked and the
-            ' Indeterminate state. Either state saves "Yes".
             If Me.chkDisableRestricted.Checked = True Then
                 disableRestriction = "Yes"
             Else

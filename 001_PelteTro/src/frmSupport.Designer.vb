@@ -154,7 +154,7 @@ Partial Class frmSupport
         Me.chkDBLogFile.Size = New System.Drawing.Size(333, 19)
         Me.chkDBLogFile.TabIndex = 9
         Me.chkDBLogFile.Text = "Enclose Child Safe Parental Control Systems database and log"
-        Me.chkDBLogFile.ThreeState = True
+        Me.chkDBLogFile.ThreeState = False
         Me.chkDBLogFile.UseCompatibleTextRendering = True
         Me.chkDBLogFile.UseVisualStyleBackColor = False
         Me.chkDBLogFile.Visible = False
