@@ -259,6 +259,7 @@ Public Class frmRestrictedSites
             UsrSiteListID = Trim(dgvWebSites.Item(2, selectedRow).Value.ToString())
             UsrSite = Trim(dgvWebSites.Item(1, selectedRow).Value.ToString())
         Catch ex As Exception
+            UsrSiteListID = ""
             Common.ErrorLog("", Environment.MachineName, Me.Name, "dgvWebSites_CellClick", ex.Message)
         Finally
             GC.Collect()
