@@ -184,6 +184,7 @@ Partial Public Class frmEditUser
             Else
                 iMyResult = 0
             End If
+            oProcess.Dispose()
 
             If File.Exists(strbatchFilePath) = True Then
                 File.Delete(strbatchFilePath)
@@ -223,6 +224,7 @@ Partial Public Class frmEditUser
             Else
                 iMyResult = 0
             End If
+            oProcess.Dispose()
 
             If File.Exists(strbatchFilePath) = True Then
                 File.Delete(strbatchFilePath)
