@@ -101,6 +101,7 @@ Partial Public Class frmEditUser
                 ' keeps the form open.
                 ErrorLog("", Environment.MachineName, "frmEditUser", "frmEditUser_FormClosing", "Registry Hive = true : " & ex.Message)
             End Try
+            CloseHandle(MyToken)
         End If
         ' Closing without Cancel leaves the loaded registry hive in place; only the Cancel path
         ' unloads it.

@@ -447,7 +447,8 @@ Partial Public Class frmEditUser
         'get a handle to the current process
         hProcess = GetCurrentProcess()
 
-        'get the process token (adjust privileges and query)
+        'get the process token (adjust privileges and query); the one from an earlier call is closed
+        If MyToken <> IntPtr.Zero Then CloseHandle(MyToken)
         status = OpenProcessToken(hProcess, TOKEN_ADJUST_PRIVLEGES Or TOKEN_QUERY, MyToken)
         If status = 0 Then Throw New Win32Exception()
         '******************************************************************
@@ -475,7 +476,6 @@ Partial Public Class frmEditUser
         TP2.Privileges.attributes = SE_PRIVILEGE_ENABLED
         TP2.Privileges.luid = TP4
         status = AdjustTokenPrivileges(MyToken, 0, TP2, TP2.Size, TokenPrivilegesBefore, Tempo)
-        CloseHandle(MyToken)
         bRegistryHive = True
         If status = 0 Then Throw New Win32Exception()
         '***************************************************************
