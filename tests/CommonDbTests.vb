@@ -90,7 +90,7 @@ Public Class CommonDbTests
     <Fact>
     Public Sub CheckPWDBindsTheNameAndPassword()
         Dim c As EvleVel.Common = TestDb.Fresh()
-        TestDb.Exec("INSERT INTO UsrAccountMaster (UsrLogInName, UsrPwd) VALUES ('a''b?', 'p?''x')")
+        TestDb.Exec("INSERT INTO UsrAccountMaster (UsrLogInName, UsrPwd) VALUES ('a''b?', '" & EvleVel.Common.HashPassword("p?'x") & "')")
         EvleVel.Common.gUserName = "a'b?"
         Assert.True(c.CheckPWD("p?'x"))
         Assert.False(c.CheckPWD("p?"))

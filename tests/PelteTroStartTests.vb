@@ -156,6 +156,7 @@ Public Class PelteTroStartTests
                 Assert.Contains("has been created successfully", boxes.Texts(1))
             End Using
             Assert.Equal(1L, CLng(TestDb.Scalar("SELECT UsrProfileID_FK FROM UsrAccountMaster WHERE UsrLogInName='" & name & "'")))
+            Assert.True(EvleVel.Common.VerifyPassword("pw1234", CStr(TestDb.Scalar("SELECT UsrPwd FROM UsrAccountMaster WHERE UsrLogInName='" & name & "'"))))
             For Each pair In {({"TrnWebFilterCategory WHERE UserID_FK", "MstDefaultWebFiltering"}),
                               ({"UsrWindowsConfigRestriction WHERE UsrAccountID_FK", "MstDefaultAdvancedRestriction"}),
                               ({"UsrProgramBlocked WHERE UsrAccountID_FK", "MstDefaultProgramBlock"})}
@@ -181,7 +182,10 @@ Public Class PelteTroStartTests
             Next
             Assert.Contains("greater than 3", boxes.Texts(0))
             Assert.Contains("does not match", boxes.Texts(1))
-            Assert.Equal("abcd", TestDb.Scalar("SELECT [Password] FROM [setup]"))
+            ' stored salted and hashed, not as typed
+            Dim stored As String = CStr(TestDb.Scalar("SELECT [Password] FROM [setup]"))
+            Assert.NotEqual("abcd", stored)
+            Assert.True(EvleVel.Common.VerifyPassword("abcd", stored))
             Dim home As frmUser = OpenForm(Of frmUser)()
             Assert.True(home.bReboot)
             home.Close()

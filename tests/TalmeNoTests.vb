@@ -160,7 +160,7 @@ Friend NotInheritable Class CleanUpKit
     Public Sub SetAdminPassword(ByVal password As String)
         Dim dt As New DataTable("setup")
         dt.Columns.Add("Password")
-        dt.Rows.Add(password)
+        dt.Rows.Add(EvleVel.Common.HashPassword(password))
         db.InsertUpdate(dt, False)
     End Sub
 

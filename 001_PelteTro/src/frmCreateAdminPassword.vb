@@ -87,8 +87,8 @@ Public Class frmCreateAdminPassword
                 Exit Sub
             End If
 
-            ' ********* change the password
-            strQuery = "UPDATE " & "[setup]" & " SET " & "[Password]" & "='" & Replace(txtNewPassword.Text.Trim, "'", "''") & "'"
+            ' ********* change the password (stored salted and hashed, see Common.HashPassword)
+            strQuery = "UPDATE " & "[setup]" & " SET " & "[Password]" & "='" & Replace(Common.HashPassword(txtNewPassword.Text.Trim), "'", "''") & "'"
             objCommon.ExecuteDML(strQuery)
 
             ' ********* update file permission

@@ -256,7 +256,7 @@ Public Class frmUserCreate
                 dr = .NewRow
 
                 dr(0) = txtUserName.Text.Trim()
-                dr(1) = txtPwd.Text.Trim()
+                dr(1) = Common.HashPassword(txtPwd.Text.Trim())
 
                 If (rbtnExistingProfile.Checked) Then
                     dr(2) = strAccountTypeID_FK

@@ -63,7 +63,7 @@ Public Class frmValidatePWD
                 Exit Sub
             End If
 
-            If txtNewPassword.Text.Trim = Common.gSiteEnablePWD Then
+            If Common.VerifyPassword(txtNewPassword.Text.Trim, Common.gSiteEnablePWD) Then
                 Dim frmuni As New frmUninstall
                 frmuni.Show()
                 Me.Hide()

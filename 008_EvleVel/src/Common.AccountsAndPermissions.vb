@@ -19,6 +19,31 @@ Partial Public Class Common
     Public Shared gInternetWarningCount As Integer = 0
     Public Shared gCloseBrowserCount As Integer = 0
 
+    ''' <summary>
+    ''' A password as it is stored in [setup] and UsrAccountMaster: a random salt and the PBKDF2
+    ''' (SHA-256) hash of the password with it, both Base64, as "salt:hash".
+    ''' </summary>
+    Public Shared Function HashPassword(ByVal password As String) As String
+        Dim salt(15) As Byte
+        Using rng As New Security.Cryptography.RNGCryptoServiceProvider()
+            rng.GetBytes(salt)
+        End Using
+        Return Convert.ToBase64String(salt) & ":" & PasswordHash(password, salt)
+    End Function
+
+    ''' <summary>True when password gives the stored "salt:hash" of HashPassword.</summary>
+    Public Shared Function VerifyPassword(ByVal password As String, ByVal stored As String) As Boolean
+        Dim parts() As String = (stored & "").Split(":"c)
+        If parts.Length <> 2 Then Return False
+        Return PasswordHash(password, Convert.FromBase64String(parts(0))) = parts(1)
+    End Function
+
+    Private Shared Function PasswordHash(ByVal password As String, ByVal salt() As Byte) As String
+        Using kdf As New Security.Cryptography.Rfc2898DeriveBytes(password, salt, 10000, Security.Cryptography.HashAlgorithmName.SHA256)
+            Return Convert.ToBase64String(kdf.GetBytes(32))
+        End Using
+    End Function
+
     Public Function CreateDataSetMultiple(ByVal query As String) As DataSet
         Dim multiQueries() As String
         Dim ds = New DataSet()

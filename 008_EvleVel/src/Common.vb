@@ -671,12 +671,12 @@ Partial Public Class Common
         Dim blnValid As Boolean = True
         Dim UserDataTable As DataTable = New DataTable("UsrAccountMaster")
         Dim strSql As String = ""
-        strSql = "SELECT * FROM UsrAccountMaster WHERE UsrLogInName = ? AND UsrPwd = ?"
+        strSql = "SELECT * FROM UsrAccountMaster WHERE UsrLogInName = ?"
         Dim da As OleDbDataAdapter = CreateAdapter(strSql)
         da.SelectCommand.Parameters.AddWithValue("@UsrLogInName", If(gUserName, ""))
-        da.SelectCommand.Parameters.AddWithValue("@UsrPwd", If(UserPWD, ""))
         da.Fill(UserDataTable)
-        If UserDataTable.Rows.Count > 0 Then
+        ' UsrPwd holds the salted hash of Common.HashPassword.
+        If UserDataTable.Rows.Count > 0 AndAlso VerifyPassword(If(UserPWD, ""), UserDataTable.Rows(0)("UsrPwd") & "") Then
             blnValid = True
         Else
             blnValid = False
