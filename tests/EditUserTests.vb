@@ -255,6 +255,11 @@ Public Class EditUserTests
         Dim trusted As frmTrustedSites = Application.OpenForms.OfType(Of frmTrustedSites)().First()
         Ctl(Of TextBox)(trusted, "txtAddAddress").Text = "www.example.com"
         Raise(Ctl(Of TextBox)(trusted, "txtAddAddress"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+        ' a failed save is shown and the form stays open with the list, which OK then saves
+        TestDb.Exec("CREATE TRIGGER fail BEFORE INSERT ON UsrSiteRestrictionList BEGIN SELECT RAISE(ABORT,'disk full'); END")
+        Ctl(Of Button)(trusted, "btnOK").PerformClick()
+        Assert.False(trusted.IsDisposed)
+        TestDb.Exec("DROP TRIGGER fail")
         Ctl(Of Button)(trusted, "btnOK").PerformClick()
         Assert.Equal(1, Count("UsrSiteRestrictionList", "UsrAccountID_FK='" & User & "' AND IsTrusted=Yes AND SiteName='example'"))
 

@@ -194,9 +194,15 @@ Public Class frmTrustedSites
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
-        ' OK saves and then closes. Cancel closes without saving, so adds and removes made in the
+        ' OK saves and then closes; a failed save is shown and the form stays open with the list,
+        ' so OK can save it again. Cancel closes without saving, so adds and removes made in the
         ' grid are lost.
-        Call InsertToDB(dtWebSites)
+        Try
+            Call InsertToDB(dtWebSites)
+        Catch ex As Exception
+            objCommon.MessageShow_Error("The website list could not be saved. " & ex.Message)
+            Exit Sub
+        End Try
         Me.Dispose()
 
     End Sub
@@ -205,8 +211,9 @@ Public Class frmTrustedSites
 
         Try
             ' Saving replaces all of the user's trusted rows. UsrSiteListID and Flag are not
-            ' written back. If an insert fails, the exception is logged and the loop stops. The
-            ' delete has already run, so only the rows inserted before the failure remain.
+            ' written back. If an insert fails, the exception is logged and passed on and the loop
+            ' stops. The delete has already run, so only the rows inserted before the failure
+            ' remain until the list is saved again.
             Dim sSql As String = "Delete from UsrSiteRestrictionList where UsrAccountID_FK='" & CStr(Common.gUserName).Replace("'", "''") & "' and IsTrusted=Yes"
             objCommon.ExecuteDML(sSql)
             For r As Integer = 0 To dt.Rows.Count - 1
@@ -215,6 +222,7 @@ Public Class frmTrustedSites
             Next
         Catch ex As Exception
             Common.ErrorLog("", Environment.MachineName, Me.Name, "InsertToDB", ex.Message)
+            Throw
         End Try
 
     End Sub
