@@ -241,10 +241,12 @@ Public Class EditUserTests
 
     <Fact>
     Public Sub LockOutSavesTheRowScriptAndShell()
+        TestDb.Exec("INSERT INTO UsrLockOut(UsrAccountID_FK,LockFromDate,LockEndDate,LockDays) VALUES('other_kid',46373,46375,'3')")
         SubmitDialog(Of frmLockOutUser)("btnLockoutUser", "cmbLockoutUserDays", 3)
 
         Assert.Equal("3", TestDb.Scalar("SELECT LockDays FROM UsrLockOut WHERE UsrAccountID_FK='" & User & "'").ToString())
-        Assert.Contains("WshNetwork.UserName = """ & User & """", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "LockoutUser.vbs")))
+        ' one If/ElseIf chain: a locked user's block is the only one that runs, no shell or userinit after the logoff
+        Assert.Contains("ElseIf WshNetwork.UserName = """ & User & """ Then", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "LockoutUser.vbs")))
         Assert.Contains("LockoutUser.vbs", CStr(HkuValue(Winlogon, "Shell")))
     End Sub
 

@@ -140,7 +140,7 @@ Public Class frmLockOutUser
 
             If dtUsrLockOut.Rows.Count > 0 Then
                 For RowCount = 0 To dtUsrLockOut.Rows.Count - 1
-                    sb.AppendLine("If WshNetwork.UserName = """ & dtUsrLockOut.Rows(RowCount).Item("UsrAccountID_FK") & """ Then")
+                    sb.AppendLine(If(RowCount = 0, "If", "ElseIf") & " WshNetwork.UserName = """ & dtUsrLockOut.Rows(RowCount).Item("UsrAccountID_FK") & """ Then")
                     sb.AppendLine("If Date >= CDate(""" & CDate(dtUsrLockOut.Rows(RowCount).Item("LockFromDate")).ToString("dd-MMM-yyyy") & """) And Date <= CDate(""" & CDate(dtUsrLockOut.Rows(RowCount).Item("LockEndDate")).ToString("dd-MMM-yyyy") & """) Then")
                     sb.AppendLine("MsgBox ""Sorry! You have been locked out by the Administrator."", 1, ""Family Guard""")
                     ' Logs the user off, forcing running programs to close.
@@ -149,14 +149,15 @@ Public Class frmLockOutUser
                     sb.AppendLine("WshShell.RegWrite ""HKCU\Software\Microsoft\Windows NT\CurrentVersion\Winlogon\Shell"", ""explorer.exe"", ""REG_SZ""")
                     sb.AppendLine("WshShell.Run ""userinit.exe""")
                     sb.AppendLine("End If")
-                    ' Only the last user block gets an Else, which sets the Explorer shell and
-                    ' runs userinit for anyone other than that row's user.
+                    ' The rows form one If/ElseIf chain, so only the logged-on user's block runs.
+                    ' After the last row an Else sets the Explorer shell and runs userinit for
+                    ' anyone without a row.
                     If RowCount = dtUsrLockOut.Rows.Count - 1 Then
                         sb.AppendLine("Else")
                         sb.AppendLine("WshShell.RegWrite ""HKCU\Software\Microsoft\Windows NT\CurrentVersion\Winlogon\Shell"", ""explorer.exe"", ""REG_SZ""")
                         sb.AppendLine("WshShell.Run ""userinit.exe""")
+                        sb.AppendLine("End If")
                     End If
-                    sb.AppendLine("End If")
                 Next
             Else
                 sb.AppendLine("WshShell.RegWrite ""HKCU\Software\Microsoft\Windows NT\CurrentVersion\Winlogon\Shell"", ""explorer.exe"", ""REG_SZ""")
