@@ -45,6 +45,7 @@ Public Class WindowsTests
         Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(run)
             Assert.Equal(Application.StartupPath & "\EvreRen.exe", key.GetValue("EvreRen"))
         End Using
+        Assert.Equal(Application.StartupPath & "\EvreRen.exe", c.QueryValue(EvleVel.Common.HKEY_LOCAL_MACHINE, run, "EvreRen"))
     End Sub
 
     <Fact>
