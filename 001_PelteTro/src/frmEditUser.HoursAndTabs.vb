@@ -78,8 +78,8 @@ Partial Public Class frmEditUser
                   ' For example, "17" gives 16/2 = 8 and 16\2 = 8, while "18" gives 17/2 = 8.5 and
                   ' 17\2 = 8.
                   strInternet_Usage = strInternet_Usage & _
-                   getFormatTime(IIf(strINetFromTime(j) Is DBNull.Value Or strINetFromTime(j).Length = 0, 0, strINetFromTime(j) - 1) / 2, _
-                               IIf(strINetFromTime(j) Is DBNull.Value Or strINetFromTime(j).Length = 0, 0, strINetFromTime(j) - 1) \ 2, False) & "-" & _
+                   getFormatTime(If(strINetFromTime(j) Is DBNull.Value Or strINetFromTime(j).Length = 0, 0, strINetFromTime(j) - 1) / 2, _
+                               If(strINetFromTime(j) Is DBNull.Value Or strINetFromTime(j).Length = 0, 0, strINetFromTime(j) - 1) \ 2, False) & "-" & _
                                getFormatTime(IIf(strINetToTime(j) Is DBNull.Value Or strINetToTime(j).Length = 0, 0, strINetToTime(j)) / 2, _
                                IIf(strINetToTime(j) Is DBNull.Value Or strINetToTime(j).Length = 0, 0, strINetToTime(j)) \ 2, False)
                Next
