@@ -56,53 +56,59 @@ Partial Public Class frmEditUser
                     load_reg(ip_path, strKeyName)
                     Dim systemroot As RegistryKey
                     Dim usersystemroot As RegistryKey
-                    Dim _subkey As RegistryKey
-                    Dim Regsubkey As RegistryKey
+                    Dim _subkey As RegistryKey = Nothing
+                    Dim Regsubkey As RegistryKey = Nothing
                     systemroot = Registry.Users
                     usersystemroot = Registry.Users
-                    _subkey = systemroot.OpenSubKey(path, True)
-                    Dim subKeyControlPanel As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\"
-                    Dim subKeyProgramControl As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\Restrictions"
+                    ' The hive is unloaded in Finally, also when a key cannot be written.
                     Try
-                        Regsubkey = usersystemroot.OpenSubKey(subKeyControlPanel, True)
-                        If Regsubkey Is Nothing Then
-                            Regsubkey = usersystemroot.CreateSubKey(subKeyControlPanel)
-                        End If
-                        Regsubkey.Close()
-                        Regsubkey = usersystemroot.OpenSubKey(subKeyProgramControl, True)
-                        If Regsubkey Is Nothing Then
-                            Regsubkey = usersystemroot.CreateSubKey(subKeyProgramControl)
-                        Else
+                        _subkey = systemroot.OpenSubKey(path, True)
+                        Dim subKeyControlPanel As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\"
+                        Dim subKeyProgramControl As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\Restrictions"
+                        Try
+                            Regsubkey = usersystemroot.OpenSubKey(subKeyControlPanel, True)
+                            If Regsubkey Is Nothing Then
+                                Regsubkey = usersystemroot.CreateSubKey(subKeyControlPanel)
+                            End If
                             Regsubkey.Close()
                             Regsubkey = usersystemroot.OpenSubKey(subKeyProgramControl, True)
+                            If Regsubkey Is Nothing Then
+                                Regsubkey = usersystemroot.CreateSubKey(subKeyProgramControl)
+                            Else
+                                Regsubkey.Close()
+                                Regsubkey = usersystemroot.OpenSubKey(subKeyProgramControl, True)
+                            End If
+                            Regsubkey.SetValue("NoBrowserOptions", "1", RegistryValueKind.DWord)
+                            Regsubkey.Close()
+                            usersystemroot.Close()
+                        Catch ex As Exception
+                            Common.ErrorLog("", Environment.MachineName, Me.Name, "RegistryEntryForInternet-NoBrowserOptions", ex.Message)
+                        End Try
+                        If _subkey Is Nothing Then
+                            _subkey = systemroot.CreateSubKey(path)
+                        Else
+                            _subkey.Close()
+                            _subkey = systemroot.OpenSubKey(path, True)
                         End If
-                        Regsubkey.SetValue("NoBrowserOptions", "1", RegistryValueKind.DWord)
-                        Regsubkey.Close()
-                        usersystemroot.Close()
-                    Catch ex As Exception
-                        Common.ErrorLog("", Environment.MachineName, Me.Name, "RegistryEntryForInternet-NoBrowserOptions", ex.Message)
+                        _subkey.SetValue("ProxyEnable", 1, RegistryValueKind.DWord)
+                        ' Writing the value first means it always exists, so DeleteValue with
+                        ' throwOnMissing = True does not throw when the key never had a User Agent.
+                        _subkey.SetValue("User Agent", "", RegistryValueKind.String)
+                        _subkey.DeleteValue("User Agent", True)
+                        ' All three protocols go to the local proxy on port 8080. ProxyOverride holds
+                        ' the semicolon-separated hosts that skip it.
+                        _subkey.SetValue("ProxyServer", "http=127.0.0.1:8080;https=127.0.0.1:8080;ftp=127.0.0.1:8080", RegistryValueKind.String)
+                        _subkey.SetValue("ProxyOverride", strbypassKeywordslist, RegistryValueKind.String)
+                        _subkey.SetValue("NoBrowserOptions", "1", RegistryValueKind.DWord)
+                    Finally
+                        If Regsubkey IsNot Nothing Then Regsubkey.Close()
+                        If _subkey IsNot Nothing Then _subkey.Close()
+                        systemroot.Close()
+                        ' This runs only after every key opened under the loaded hive has been
+                        ' closed, because Windows will not unload a hive while handles into it are
+                        ' open.
+                        unload_reg(strKeyName, True)
                     End Try
-                    If _subkey Is Nothing Then
-                        _subkey = systemroot.CreateSubKey(path)
-                    Else
-                        _subkey.Close()
-                        _subkey = systemroot.OpenSubKey(path, True)
-                    End If
-                    _subkey.SetValue("ProxyEnable", 1, RegistryValueKind.DWord)
-                    ' Writing the value first means it always exists, so DeleteValue with
-                    ' throwOnMissing = True does not throw when the key never had a User Agent.
-                    _subkey.SetValue("User Agent", "", RegistryValueKind.String)
-                    _subkey.DeleteValue("User Agent", True)
-                    ' All three protocols go to the local proxy on port 8080. ProxyOverride holds
-                    ' the semicolon-separated hosts that skip it.
-                    _subkey.SetValue("ProxyServer", "http=127.0.0.1:8080;https=127.0.0.1:8080;ftp=127.0.0.1:8080", RegistryValueKind.String)
-                    _subkey.SetValue("ProxyOverride", strbypassKeywordslist, RegistryValueKind.String)
-                    _subkey.SetValue("NoBrowserOptions", "1", RegistryValueKind.DWord)
-                    _subkey.Close()
-                    systemroot.Close()
-                    ' This runs only after every key opened under the loaded hive has been closed,
-                    ' because Windows will not unload a hive while handles into it are open.
-                    unload_reg(strKeyName, True)
                     '#############################################################
                 End If
             End If

@@ -165,20 +165,25 @@ Partial Public Class frmEditUser
             load_reg(ip_path, strKeyName)
             ErrorLog("", Environment.MachineName, Me.Name, "RegistryEntryForLockoutUser", "Start")
             Dim OpenReg As RegistryKey = Registry.Users
-            Dim key As RegistryKey = OpenReg.OpenSubKey(path, True)
-            If key Is Nothing Then
-                key = OpenReg.CreateSubKey(path)
-            Else
-                key.Close()
+            Dim key As RegistryKey = Nothing
+            ' The hive is unloaded in Finally, also when the key cannot be written.
+            Try
                 key = OpenReg.OpenSubKey(path, True)
-            End If
+                If key Is Nothing Then
+                    key = OpenReg.CreateSubKey(path)
+                Else
+                    key.Close()
+                    key = OpenReg.OpenSubKey(path, True)
+                End If
 
-            ' Winlogon Shell is pointed at wscript running LockoutUser.vbs from the startup
-            ' folder. Chr(34) quotes the script path so spaces in the install folder survive.
-            key.SetValue("Shell", Environment.GetFolderPath(System.Environment.SpecialFolder.System) + "\wscript.exe " & Chr(34) & Application.StartupPath() & "\LockoutUser.vbs" & Chr(34), RegistryValueKind.String)
-            key.Close()
-            OpenReg.Close()
-            unload_reg(strKeyName, True)
+                ' Winlogon Shell is pointed at wscript running LockoutUser.vbs from the startup
+                ' folder. Chr(34) quotes the script path so spaces in the install folder survive.
+                key.SetValue("Shell", Environment.GetFolderPath(System.Environment.SpecialFolder.System) + "\wscript.exe " & Chr(34) & Application.StartupPath() & "\LockoutUser.vbs" & Chr(34), RegistryValueKind.String)
+            Finally
+                If key IsNot Nothing Then key.Close()
+                OpenReg.Close()
+                unload_reg(strKeyName, True)
+            End Try
             ErrorLog("", Environment.MachineName, Me.Name, "RegistryEntryForLockoutUser", "End")
         Catch ex As Exception
             ErrorLog("", Environment.MachineName, Me.Name, "RegistryEntryForLockoutUser", ex.Message)

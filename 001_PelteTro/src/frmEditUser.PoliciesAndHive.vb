@@ -15,58 +15,65 @@ Partial Public Class frmEditUser
         ' One handle per key: skey is the DisallowRun subkey (Nothing when absent) and receives the
         ' program list; rkey is the parent policy key. CreateSubKey opens the key if it already
         ' exists, so this works whether or not the parent policy key is present.
-        Dim skey As Microsoft.Win32.RegistryKey = key.OpenSubKey(path & "\" & "DisallowRun", True)
-        Dim rkey As Microsoft.Win32.RegistryKey = key.CreateSubKey(path)
+        Dim skey As Microsoft.Win32.RegistryKey = Nothing
+        Dim rkey As Microsoft.Win32.RegistryKey = Nothing
+        ' The hive is unloaded in Finally, also when a key cannot be opened or written, so that
+        ' later loads of it work.
+        Try
+            skey = key.OpenSubKey(path & "\" & "DisallowRun", True)
+            rkey = key.CreateSubKey(path)
 
-        If disable Then
-            ' The flag named by names is set to 1 on the parent key, beside the DisallowRun list
-            ' it governs.
-            rkey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
-
-
-            If skey Is Nothing Then
-                skey = key.CreateSubKey(path & "\" & "DisallowRun")
-            Else
-                ' Every existing list value is deleted before the new list is written, so
-                ' DisallowRun holds only the current gDTRestrictedProgramList.
-                Dim ValName() As String = skey.GetValueNames
+            If disable Then
+                ' The flag named by names is set to 1 on the parent key, beside the DisallowRun list
+                ' it governs.
+                rkey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
 
 
-                If (ValName.Length > 0) Then
-                    For i As Integer = 0 To ValName.Length - 1
-                        skey.DeleteValue(ValName(i).ToString)
-                    Next
+                If skey Is Nothing Then
+                    skey = key.CreateSubKey(path & "\" & "DisallowRun")
+                Else
+                    ' Every existing list value is deleted before the new list is written, so
+                    ' DisallowRun holds only the current gDTRestrictedProgramList.
+                    Dim ValName() As String = skey.GetValueNames
+
+
+                    If (ValName.Length > 0) Then
+                        For i As Integer = 0 To ValName.Length - 1
+                            skey.DeleteValue(ValName(i).ToString)
+                        Next
+                    End If
                 End If
+
             End If
+            ' Without disable the flag is left as it is, and the list still goes to DisallowRun.
+            If skey Is Nothing Then skey = key.CreateSubKey(path & "\" & "DisallowRun")
 
-        End If
+            ' The column check gives the same result for every row. Without an ExeName column, the
+            ' values are named "0", "1", "2"… by row index. With it, each value is named after
+            ' ProgramName and holds the exe name.
+            For iProgramCount As Integer = 0 To gDTRestrictedProgramList.Rows.Count - 1
+                If gDTRestrictedProgramList.Columns("ExeName") Is Nothing Then
+                    skey.SetValue(iProgramCount.ToString, gDTRestrictedProgramList.Rows(iProgramCount)("ProgramName").ToString, Microsoft.Win32.RegistryValueKind.String)
 
-        ' The column check gives the same result for every row. Without an ExeName column, the
-        ' values are named "0", "1", "2"… by row index. With it, each value is named after
-        ' ProgramName and holds the exe name.
-        For iProgramCount As Integer = 0 To gDTRestrictedProgramList.Rows.Count - 1
-            If gDTRestrictedProgramList.Columns("ExeName") Is Nothing Then
-                skey.SetValue(iProgramCount.ToString, gDTRestrictedProgramList.Rows(iProgramCount)("ProgramName").ToString, Microsoft.Win32.RegistryValueKind.String)
-
-                ' Single quotes are doubled inside the SQL literal, e.g. it's becomes it''s.
-                sSQLQuery = "Insert into UsrProgramBlocked(UsrAccountID_FK,ProgramName)" & _
-                            "values('" & Replace(Common.gUserName, "'", "''") & "','" & gDTRestrictedProgramList.Rows(iProgramCount)("ProgramName").ToString().Replace("'", "''") & "')"
-                common.ExecuteDML(sSQLQuery)
-            Else
-                skey.SetValue(gDTRestrictedProgramList.Rows(iProgramCount)("ProgramName").ToString, gDTRestrictedProgramList.Rows(iProgramCount)("ExeName").ToString, Microsoft.Win32.RegistryValueKind.String)
-                sSQLQuery = "Insert into UsrProgramBlocked(UsrAccountID_FK,ProgramName)" & _
-                            "values('" & Replace(Common.gUserName, "'", "''") & "','" & gDTRestrictedProgramList.Rows(iProgramCount)("ExeName").ToString().Replace("'", "''") & "')"
-                common.ExecuteDML(sSQLQuery)
-            End If
-        Next
-
-
-        ' All key handles are closed before unload_reg, because RegUnLoadKey fails while handles
-        ' into the hive are still open.
-        rkey.Close()
-        skey.Close()
-        key.Close()
-        unload_reg(strKeyName, True)
+                    ' Single quotes are doubled inside the SQL literal, e.g. it's becomes it''s.
+                    sSQLQuery = "Insert into UsrProgramBlocked(UsrAccountID_FK,ProgramName)" & _
+                                "values('" & Replace(Common.gUserName, "'", "''") & "','" & gDTRestrictedProgramList.Rows(iProgramCount)("ProgramName").ToString().Replace("'", "''") & "')"
+                    common.ExecuteDML(sSQLQuery)
+                Else
+                    skey.SetValue(gDTRestrictedProgramList.Rows(iProgramCount)("ProgramName").ToString, gDTRestrictedProgramList.Rows(iProgramCount)("ExeName").ToString, Microsoft.Win32.RegistryValueKind.String)
+                    sSQLQuery = "Insert into UsrProgramBlocked(UsrAccountID_FK,ProgramName)" & _
+                                "values('" & Replace(Common.gUserName, "'", "''") & "','" & gDTRestrictedProgramList.Rows(iProgramCount)("ExeName").ToString().Replace("'", "''") & "')"
+                    common.ExecuteDML(sSQLQuery)
+                End If
+            Next
+        Finally
+            ' All key handles are closed before unload_reg, because RegUnLoadKey fails while
+            ' handles into the hive are still open.
+            If rkey IsNot Nothing Then rkey.Close()
+            If skey IsNot Nothing Then skey.Close()
+            key.Close()
+            unload_reg(strKeyName, True)
+        End Try
     End Sub
 
 
@@ -80,35 +87,42 @@ Partial Public Class frmEditUser
 
             ' path is used as given, so the caller must prefix it with the hive name under
             ' HKEY_USERS. One handle per key, as in the overload above.
-            Dim skey As Microsoft.Win32.RegistryKey = key.OpenSubKey(path & "\" & "DisallowRun", True)
-            Dim rkey As Microsoft.Win32.RegistryKey = key.CreateSubKey(path)
+            Dim skey As Microsoft.Win32.RegistryKey = Nothing
+            Dim rkey As Microsoft.Win32.RegistryKey = Nothing
+            ' The hive is unloaded in Finally, also when a key cannot be opened or written.
+            Try
+                skey = key.OpenSubKey(path & "\" & "DisallowRun", True)
+                rkey = key.CreateSubKey(path)
 
-            If disable Then
-                rkey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                If disable Then
+                    rkey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
 
-                If skey Is Nothing Then
-                    skey = key.CreateSubKey(path & "\" & "DisallowRun")
-                Else
+                    If skey Is Nothing Then
+                        skey = key.CreateSubKey(path & "\" & "DisallowRun")
+                    Else
 
+                    End If
                 End If
-            End If
-            Dim dsIM As New DataSet
-            ' Every messenger in MstInstantMessenger is added on each call. Existing DisallowRun
-            ' values are not cleared here, and a value with the same IMName is overwritten.
-            dsIM = common.CreateDataSet("Select * From MstInstantMessenger")
-            If dsIM.Tables(0).Rows.Count > 0 Then
-                For Each dr As DataRow In dsIM.Tables(0).Rows
-                    skey.SetValue(dr("IMName").ToString, dr("IMEXEName").ToString, Microsoft.Win32.RegistryValueKind.String)
-                    sSQLQuery = "Insert into UsrProgramBlocked(UsrAccountID_FK,ProgramName)" & _
-                                "values('" & Replace(Common.gUserName, "'", "''") & "','" & dr("IMEXEName").ToString().Replace("'", "''") & "')"
-                    common.ExecuteDML(sSQLQuery)
-                Next
-            End If
-
-            rkey.Close()
-            skey.Close()
-            key.Close()
-            unload_reg(strKeyName, True)
+                ' Without disable the flag is left as it is, and the messengers still go to DisallowRun.
+                If skey Is Nothing Then skey = key.CreateSubKey(path & "\" & "DisallowRun")
+                Dim dsIM As New DataSet
+                ' Every messenger in MstInstantMessenger is added on each call. Existing DisallowRun
+                ' values are not cleared here, and a value with the same IMName is overwritten.
+                dsIM = common.CreateDataSet("Select * From MstInstantMessenger")
+                If dsIM.Tables(0).Rows.Count > 0 Then
+                    For Each dr As DataRow In dsIM.Tables(0).Rows
+                        skey.SetValue(dr("IMName").ToString, dr("IMEXEName").ToString, Microsoft.Win32.RegistryValueKind.String)
+                        sSQLQuery = "Insert into UsrProgramBlocked(UsrAccountID_FK,ProgramName)" & _
+                                    "values('" & Replace(Common.gUserName, "'", "''") & "','" & dr("IMEXEName").ToString().Replace("'", "''") & "')"
+                        common.ExecuteDML(sSQLQuery)
+                    Next
+                End If
+            Finally
+                If rkey IsNot Nothing Then rkey.Close()
+                If skey IsNot Nothing Then skey.Close()
+                key.Close()
+                unload_reg(strKeyName, True)
+            End Try
         Catch ex As Exception
             Throw ex
         End Try
@@ -344,14 +358,19 @@ Partial Public Class frmEditUser
             ' kid\software\Microsoft\Windows\CurrentVersion\Policies\explorer.
             path = strKeyName + path
 
-            Dim rkey As Microsoft.Win32.RegistryKey = key.CreateSubKey(path)
-            If disable Then
-                rkey.SetValue(names, ID_path, Microsoft.Win32.RegistryValueKind.DWord)
+            Dim rkey As Microsoft.Win32.RegistryKey = Nothing
+            ' The hive is unloaded in Finally, also when the key cannot be written.
+            Try
+                rkey = key.CreateSubKey(path)
+                If disable Then
+                    rkey.SetValue(names, ID_path, Microsoft.Win32.RegistryValueKind.DWord)
 
-            End If
-            rkey.Close()
-            key.Close()
-            unload_reg(strKeyName, True)
+                End If
+            Finally
+                If rkey IsNot Nothing Then rkey.Close()
+                key.Close()
+                unload_reg(strKeyName, True)
+            End Try
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString())
@@ -410,7 +429,7 @@ Partial Public Class frmEditUser
             Dim objRegistryKey As Microsoft.Win32.RegistryKey
             objRegistryKey = Microsoft.Win32.Registry.CurrentUser
             objSubKey = objRegistryKey.CreateSubKey("Software\Policies\Microsoft\Windows\System")
-            If enable = 1 Then
+            If enable Then
                 objSubKey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
             Else
                 objSubKey.SetValue(names, 0, Microsoft.Win32.RegistryValueKind.DWord)
@@ -491,33 +510,43 @@ Partial Public Class frmEditUser
         key = Microsoft.Win32.Registry.Users
 
         ' CreateSubKey creates any missing policy keys along the path inside the loaded hive.
-        Dim rkey As Microsoft.Win32.RegistryKey = key.CreateSubKey(path)
+        ' The hive is unloaded in Finally, also when the key cannot be written.
+        Dim rkey As Microsoft.Win32.RegistryKey = Nothing
+        Try
+            rkey = key.CreateSubKey(path)
 
-        If (disable) Then
+            If (disable) Then
 
-            rkey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                rkey.SetValue(names, 1, Microsoft.Win32.RegistryValueKind.DWord)
 
 
-        End If
-        rkey.Close()
-        key.Close()
-        unload_reg(strKeyName, True)
+            End If
+        Finally
+            If rkey IsNot Nothing Then rkey.Close()
+            key.Close()
+            unload_reg(strKeyName, True)
+        End Try
     End Sub
     Private Sub Enable(ByVal path As String, ByVal disable As Boolean, ByVal names As String, ByVal message As String, ByVal ip_path As String, ByVal strKeyName As String)
         load_reg(ip_path, strKeyName)
         Dim key As Microsoft.Win32.RegistryKey
         key = Microsoft.Win32.Registry.Users
 
-        Dim rkey As Microsoft.Win32.RegistryKey = key.CreateSubKey(path)
+        Dim rkey As Microsoft.Win32.RegistryKey = Nothing
+        Try
+            rkey = key.CreateSubKey(path)
 
-        If (disable) Then
-            ' Enabling writes 0 rather than deleting the value. Nothing is written unless the flag
-            ' passed in is True.
-            rkey.SetValue(names, 0, Microsoft.Win32.RegistryValueKind.DWord)
-        End If
-        rkey.Close()
-        key.Close()
-        unload_reg(strKeyName, True)
+            If (disable) Then
+                ' Enabling writes 0 rather than deleting the value. Nothing is written unless the
+                ' flag passed in is True.
+                rkey.SetValue(names, 0, Microsoft.Win32.RegistryValueKind.DWord)
+            End If
+        Finally
+            ' As in Disable, the hive is unloaded also when the key cannot be written.
+            If rkey IsNot Nothing Then rkey.Close()
+            key.Close()
+            unload_reg(strKeyName, True)
+        End Try
     End Sub
 
     Private Sub load_reg(ByVal ip_path As String, ByVal strKeyName As String)

@@ -498,32 +498,37 @@ Jump:           If tNodeParent.Tag <> "0" Then ChangeAccess(tNodeParent, "Child"
 
         Dim reg As RegistryKey = Registry.Users
         'Delete Disallow
-        Dim regChildDeny As RegistryKey = reg.OpenSubKey(path, True)
-        Dim regChildDisallow As RegistryKey = reg.OpenSubKey(path & "\DisallowRun", True)
-        ' If explorer is missing it is created, and DisallowRun is then deleted if present. If
-        ' explorer exists, DisallowRun is created when absent and deleted when present. Either
-        ' way, no earlier DisallowRun values survive.
-        If regChildDeny Is Nothing Then
-            regChildDeny = reg.CreateSubKey(path)
-        Else
-            regChildDeny.Close()
-            regChildDeny = reg.OpenSubKey(path & "\DisallowRun", True)
-        End If
+        Dim regChildDeny As RegistryKey = Nothing
+        Dim regChildDisallow As RegistryKey = Nothing
+        ' The hive is unloaded in Finally, also when a key cannot be opened, created or deleted.
+        Try
+            regChildDeny = reg.OpenSubKey(path, True)
+            regChildDisallow = reg.OpenSubKey(path & "\DisallowRun", True)
+            ' If explorer is missing it is created, and DisallowRun is then deleted if present. If
+            ' explorer exists, DisallowRun is created when absent and deleted when present. Either
+            ' way, no earlier DisallowRun values survive.
+            If regChildDeny Is Nothing Then
+                regChildDeny = reg.CreateSubKey(path)
+            Else
+                regChildDeny.Close()
+                regChildDeny = reg.OpenSubKey(path & "\DisallowRun", True)
+            End If
 
-        If regChildDeny Is Nothing Then
-            regChildDeny = reg.CreateSubKey(path & "\DisallowRun")
-        Else
-            reg.DeleteSubKeyTree(path & "\DisallowRun", False)
-        End If
-
-        ' Every key handle is closed before unload_reg, because a loaded hive cannot be unloaded
-        ' while keys in it are still open.
-        regChildDeny.Close()
-        If Not regChildDisallow Is Nothing Then
-            regChildDisallow.Close()
-        End If
-        reg.Close()
-        unload_reg(strKeyName, True)
+            If regChildDeny Is Nothing Then
+                regChildDeny = reg.CreateSubKey(path & "\DisallowRun")
+            Else
+                reg.DeleteSubKeyTree(path & "\DisallowRun", False)
+            End If
+        Finally
+            ' Every key handle is closed before unload_reg, because a loaded hive cannot be
+            ' unloaded while keys in it are still open.
+            If regChildDeny IsNot Nothing Then regChildDeny.Close()
+            If Not regChildDisallow Is Nothing Then
+                regChildDisallow.Close()
+            End If
+            reg.Close()
+            unload_reg(strKeyName, True)
+        End Try
         GC.Collect()
     End Sub
     Private Sub AddProgramAccessDataRow(ByVal dt As DataTable, ByVal nod As System.Windows.Forms.TreeNode, ByVal dtProgramRestrictionList As DataTable)

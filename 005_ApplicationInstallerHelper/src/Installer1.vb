@@ -698,80 +698,82 @@ Imports System.Security.Cryptography.X509Certificates
         ' If the hive could not be loaded, nothing is changed and no unload is attempted.
         If bPathFound Then
             ntuser = Microsoft.Win32.Registry.Users
-
-            If bProgramAccess = True Then
-                ' The DisallowRun subkey is removed together with the value of the same name.
-                path = strKeyName.ToString() + "\software\Microsoft\Windows\CurrentVersion\Policies\explorer"
-                SubSubKey = ntuser.OpenSubKey(path + "\DisallowRun", True)
-                DeleteRegistryValue(path, ntuser, SubSubKey, bProgramAccess, "DisallowRun")
-                DeleteRegistryEntry(path, ntuser, SubSubKey, bProgramAccess, "DisallowRun")
-            End If
-
-
+            ' The hive is unloaded in Finally, also when a key cannot be written.
             Try
-                Dim HKEY_USERS As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users
-                Dim path1 As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\Restrictions"
-                Dim IE11Key = HKEY_USERS.OpenSubKey(path1, True)
-                ' The string "0" is converted to the DWORD 0, re-enabling the browser options
-                ' dialog. A missing Restrictions key makes IE11Key Nothing, and the error is
-                ' swallowed.
-                IE11Key.SetValue("NoBrowserOptions", "0", Microsoft.Win32.RegistryValueKind.DWord)
-                IE11Key.Close()
-                HKEY_USERS.Close()
-            Catch ex As Exception
 
+                If bProgramAccess = True Then
+                    ' The DisallowRun subkey is removed together with the value of the same name.
+                    path = strKeyName.ToString() + "\software\Microsoft\Windows\CurrentVersion\Policies\explorer"
+                    SubSubKey = ntuser.OpenSubKey(path + "\DisallowRun", True)
+                    DeleteRegistryValue(path, ntuser, SubSubKey, bProgramAccess, "DisallowRun")
+                    DeleteRegistryEntry(path, ntuser, SubSubKey, bProgramAccess, "DisallowRun")
+                End If
+
+
+                Try
+                    Dim HKEY_USERS As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users
+                    Dim path1 As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\Restrictions"
+                    Dim IE11Key = HKEY_USERS.OpenSubKey(path1, True)
+                    ' The string "0" is converted to the DWORD 0, re-enabling the browser options
+                    ' dialog. A missing Restrictions key makes IE11Key Nothing, and the error is
+                    ' swallowed.
+                    IE11Key.SetValue("NoBrowserOptions", "0", Microsoft.Win32.RegistryValueKind.DWord)
+                    IE11Key.Close()
+                    HKEY_USERS.Close()
+                Catch ex As Exception
+
+                End Try
+
+
+                If bComputerInternetAccess = True Then
+                    path = strKeyName.ToString() + "\software\Microsoft\Windows\CurrentVersion\Internet Settings"
+                    SubSubKey = ntuser.OpenSubKey(path, True)
+                    ' DeleteRegistryValue closes the key it is given, so the key is reopened before
+                    ' each delete. A missing key means the value is skipped.
+                    DeleteRegistryValue(path, ntuser, SubSubKey, bComputerInternetAccess, "ProxyEnable")
+                    SubSubKey = ntuser.OpenSubKey(path, True)
+                    DeleteRegistryValue(path, ntuser, SubSubKey, bComputerInternetAccess, "ProxyServer")
+                    SubSubKey = ntuser.OpenSubKey(path, True)
+                    DeleteRegistryValue(path, ntuser, SubSubKey, bComputerInternetAccess, "ProxyOverride")
+
+                    ' Logon-hour limits are lifted only for accounts that had internet-usage rows.
+                    RemoveUserLoginRestrictions(strKeyName)
+
+                End If
+
+
+                '-------------------------------------------------------
+                If bAdvanced = True Then
+
+                    '-------------------------------------------------------
+                    RegEnable("NoControlPanel", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
+                    ' NoDrives is set directly to 0, not through RegEnable. gUserName is the same
+                    ' account whose hive is loaded.
+                    Disable_explorer("\software\Microsoft\Windows\CurrentVersion\Policies\explorer", True, Environment.ExpandEnvironmentVariables("%SystemDrive%") & "\Documents and Settings\" & strKeyName & "\NTUSER.DAT", gUserName, 0, "NoDrives")
+                    RegEnable("NoRun", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
+                    RegEnable("NoAddRemove", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
+                    RegEnable("NoSetTaskbar", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
+                    RegEnable("NoDispCPL", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
+                    RegEnable("NoWindowsUpdate", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
+                    RegEnable("DisableTaskMgr", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
+                    RegEnable("DisableCMD", "\Software\Policies\Microsoft\Windows\System")
+
+                End If
+
+                '-------------------------------------------------------
+                If bLockoutUser = True Then
+                    '-------------------------------------------------------
+                    path = strKeyName.ToString() + "\software\Microsoft\Windows NT\CurrentVersion\Winlogon"
+                    SubSubKey = ntuser.OpenSubKey(path, True)
+
+                    DeleteRegistryValue(path, ntuser, SubSubKey, bLockoutUser, "Shell")
+                    DeleteRegistryEntry(path, ntuser, SubSubKey, bProgramAccess, "Shell")
+
+                End If
+            Finally
+                ntuser.Close()
+                unload_reg(strKeyName, True)
             End Try
-
-
-            If bComputerInternetAccess = True Then
-                path = strKeyName.ToString() + "\software\Microsoft\Windows\CurrentVersion\Internet Settings"
-                SubSubKey = ntuser.OpenSubKey(path, True)
-                ' DeleteRegistryValue closes the key it is given, so the key is reopened before
-                ' each delete. A missing key means the value is skipped.
-                DeleteRegistryValue(path, ntuser, SubSubKey, bComputerInternetAccess, "ProxyEnable")
-                SubSubKey = ntuser.OpenSubKey(path, True)
-                DeleteRegistryValue(path, ntuser, SubSubKey, bComputerInternetAccess, "ProxyServer")
-                SubSubKey = ntuser.OpenSubKey(path, True)
-                DeleteRegistryValue(path, ntuser, SubSubKey, bComputerInternetAccess, "ProxyOverride")
-
-                ' Logon-hour limits are lifted only for accounts that had internet-usage rows.
-                RemoveUserLoginRestrictions(strKeyName)
-
-            End If
-
-
-            '-------------------------------------------------------
-            If bAdvanced = True Then
-
-                '-------------------------------------------------------
-                RegEnable("NoControlPanel", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
-                ' NoDrives is set directly to 0, not through RegEnable. gUserName is the same
-                ' account whose hive is loaded.
-                Disable_explorer("\software\Microsoft\Windows\CurrentVersion\Policies\explorer", True, Environment.ExpandEnvironmentVariables("%SystemDrive%") & "\Documents and Settings\" & strKeyName & "\NTUSER.DAT", gUserName, 0, "NoDrives")
-                RegEnable("NoRun", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
-                RegEnable("NoAddRemove", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
-                RegEnable("NoSetTaskbar", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
-                RegEnable("NoDispCPL", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
-                RegEnable("NoWindowsUpdate", "\software\Microsoft\Windows\CurrentVersion\Policies\explorer")
-                RegEnable("DisableTaskMgr", "\software\Microsoft\Windows\CurrentVersion\Policies\system")
-                RegEnable("DisableCMD", "\Software\Policies\Microsoft\Windows\System")
-
-            End If
-
-            '-------------------------------------------------------
-            If bLockoutUser = True Then
-                '-------------------------------------------------------
-                path = strKeyName.ToString() + "\software\Microsoft\Windows NT\CurrentVersion\Winlogon"
-                SubSubKey = ntuser.OpenSubKey(path, True)
-
-                DeleteRegistryValue(path, ntuser, SubSubKey, bLockoutUser, "Shell")
-                DeleteRegistryEntry(path, ntuser, SubSubKey, bProgramAccess, "Shell")
-
-            End If
-
-
-            ntuser.Close()
-            unload_reg(strKeyName, True)
 
         End If
 

@@ -108,29 +108,39 @@ Public Class frmUninstall
     Private Sub Disable(ByVal path As String, ByVal disable As Boolean, ByVal names As String, ByVal message As String, ByVal ip_path As String, ByVal strKeyName As String)
 
         load_reg(ip_path, strKeyName)
+        ' The hive is unloaded in Finally, also when the key cannot be written.
+        Dim key As RegistryKey = Nothing
         With Registry.Users
-            Dim key As RegistryKey = .CreateSubKey(path)
-            If disable Then
-                key.SetValue(names, 1, RegistryValueKind.DWord)
-            End If
-            key.Close()
-            .Close()
+            Try
+                key = .CreateSubKey(path)
+                If disable Then
+                    key.SetValue(names, 1, RegistryValueKind.DWord)
+                End If
+            Finally
+                If key IsNot Nothing Then key.Close()
+                .Close()
+                unload_reg(strKeyName, True)
+            End Try
         End With
-        unload_reg(strKeyName, True)
     End Sub
 
     Private Sub Enable(ByVal path As String, ByVal disable As Boolean, ByVal names As String, ByVal message As String, ByVal ip_path As String, ByVal strKeyName As String)
 
         load_reg(ip_path, strKeyName)
+        ' The hive is unloaded in Finally, also when the key cannot be written.
+        Dim key As RegistryKey = Nothing
         With Registry.Users
-            Dim key As RegistryKey = .CreateSubKey(path)
-            If disable Then
-                key.SetValue(names, 0, RegistryValueKind.DWord)
-            End If
-            key.Close()
-            .Close()
+            Try
+                key = .CreateSubKey(path)
+                If disable Then
+                    key.SetValue(names, 0, RegistryValueKind.DWord)
+                End If
+            Finally
+                If key IsNot Nothing Then key.Close()
+                .Close()
+                unload_reg(strKeyName, True)
+            End Try
         End With
-        unload_reg(strKeyName, True)
     End Sub
 
     ''' <summary>
@@ -417,94 +427,98 @@ Public Class frmUninstall
         Dim key As RegistryKey
         load_reg(ip_path, strKeyName)
         If bPathFound Then
-            With Registry.Users
-                If bProgramAccess = True Then
-                    path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Policies\explorer"
-                    ' key is Nothing when the DisallowRun subkey is absent. In that case both
-                    ' calls below return at once, and the DisallowRun value under explorer is left
-                    ' as it is.
-                    key = .OpenSubKey(path & "\DisallowRun", True)
-                    DeleteRegistryValue(path, Registry.Users, key, bProgramAccess, "DisallowRun")
-                    DeleteRegistryEntry(path, Registry.Users, key, bProgramAccess, "DisallowRun")
+            ' The hive is unloaded in Finally, also when a key cannot be written.
+            Try
+                With Registry.Users
+                    If bProgramAccess = True Then
+                        path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Policies\explorer"
+                        ' key is Nothing when the DisallowRun subkey is absent. In that case both
+                        ' calls below return at once, and the DisallowRun value under explorer is left
+                        ' as it is.
+                        key = .OpenSubKey(path & "\DisallowRun", True)
+                        DeleteRegistryValue(path, Registry.Users, key, bProgramAccess, "DisallowRun")
+                        DeleteRegistryEntry(path, Registry.Users, key, bProgramAccess, "DisallowRun")
 
 
-                End If
-                Try
+                    End If
+                    Try
 
-                    With Registry.Users
-                        Dim keyPath As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\Restrictions"
-                        ' A missing Restrictions key leaves key1 Nothing. The resulting exception
-                        ' is caught, so the proxy and policy cleanup below still runs.
-                        Dim key1 As RegistryKey = .OpenSubKey(keyPath, True)
-                        key1.SetValue("NoBrowserOptions", "0", Microsoft.Win32.RegistryValueKind.DWord)
-                        key1.Close()
-                        .Close()
-                    End With
-                Catch ex As Exception
-                End Try
+                        With Registry.Users
+                            Dim keyPath As String = strKeyName & "\Software\Policies\Microsoft\Internet Explorer\Restrictions"
+                            ' A missing Restrictions key leaves key1 Nothing. The resulting exception
+                            ' is caught, so the proxy and policy cleanup below still runs.
+                            Dim key1 As RegistryKey = .OpenSubKey(keyPath, True)
+                            key1.SetValue("NoBrowserOptions", "0", Microsoft.Win32.RegistryValueKind.DWord)
+                            key1.Close()
+                            .Close()
+                        End With
+                    Catch ex As Exception
+                    End Try
 
-                If bComputerInternetAccess = True Then
-                    'delete proxy
-                    path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Internet Settings"
-                    ' The key is reopened before every call because DeleteRegistryValue closes the
-                    ' key it is given.
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bComputerInternetAccess, "ProxyEnable")
+                    If bComputerInternetAccess = True Then
+                        'delete proxy
+                        path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Internet Settings"
+                        ' The key is reopened before every call because DeleteRegistryValue closes the
+                        ' key it is given.
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bComputerInternetAccess, "ProxyEnable")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bComputerInternetAccess, "ProxyServer")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bComputerInternetAccess, "ProxyServer")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bComputerInternetAccess, "ProxyOverride")
-                    ' Login hours are reset only for accounts that had internet-usage rows.
-                    RemoveUserLoginRestrictions(strKeyName)
-                End If
-                ' Firefox cleanup runs for every loaded hive, whichever restriction flags are set.
-                DeleteFirefoxSettingsForDORMELIA(strKeyName)
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bComputerInternetAccess, "ProxyOverride")
+                        ' Login hours are reset only for accounts that had internet-usage rows.
+                        RemoveUserLoginRestrictions(strKeyName)
+                    End If
+                    ' Firefox cleanup runs for every loaded hive, whichever restriction flags are set.
+                    DeleteFirefoxSettingsForDORMELIA(strKeyName)
 
-                If bAdvanced = True Then
-                    path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Policies\explorer"
+                    If bAdvanced = True Then
+                        path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Policies\explorer"
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoControlPanel")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoControlPanel")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoDrives")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoDrives")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoRun")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoRun")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoAddRemove")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoAddRemove")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoSetTaskbar")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoSetTaskbar")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoWindowsUpdate")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoWindowsUpdate")
 
-                    path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Policies\system"
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoDispCPL")
+                        path = strKeyName.ToString() & "\software\Microsoft\Windows\CurrentVersion\Policies\system"
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "NoDispCPL")
 
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "DisableTaskMgr")
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "DisableTaskMgr")
 
-                    path = strKeyName.ToString() & "\Software\Policies\Microsoft\Windows\System"
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "DisableCMD")
+                        path = strKeyName.ToString() & "\Software\Policies\Microsoft\Windows\System"
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bAdvanced, "DisableCMD")
 
-                End If
+                    End If
 
-                If bLockoutUser = True Then
-                    path = strKeyName.ToString() & "\software\Microsoft\Windows NT\CurrentVersion\Winlogon"
-                    key = .OpenSubKey(path, True)
-                    DeleteRegistryValue(path, Registry.Users, key, bLockoutUser, "Shell")
-                    DeleteRegistryEntry(path, Registry.Users, key, bProgramAccess, "Shell")
-                End If
-                .Close()
-            End With
-            unload_reg(strKeyName, True)
+                    If bLockoutUser = True Then
+                        path = strKeyName.ToString() & "\software\Microsoft\Windows NT\CurrentVersion\Winlogon"
+                        key = .OpenSubKey(path, True)
+                        DeleteRegistryValue(path, Registry.Users, key, bLockoutUser, "Shell")
+                        DeleteRegistryEntry(path, Registry.Users, key, bProgramAccess, "Shell")
+                    End If
+                    .Close()
+                End With
+            Finally
+                unload_reg(strKeyName, True)
+            End Try
         End If
 
     End Sub
